@@ -8,12 +8,12 @@ Imports elbeZa.DataLayer
 Public Class frmShowReports
     Private m_SenderForm As Object
     Private Sub frmShowReports_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        frmMain.PNL_OPERATIONS.Visible = False
+        frmMain.pnlOperations.Visible = False
     End Sub
 
     Private Sub frmShowReports_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
         ' The panel returns on leaving this window unless the version has expired.
-        frmMain.PNL_OPERATIONS.Visible = Not ProgramInfo.IsExpireVersion
+        frmMain.pnlOperations.Visible = Not ProgramInfo.IsExpireVersion
     End Sub
 
     ''' <summary>
