@@ -176,6 +176,8 @@ Public Class frmIntMsg
 
     Private Sub ResizeCTL()
         Dim i As Double
+        ' The designer has 3 columns; the code indexes the 7 that ListHeaders sets.
+        If lvMSG.Columns.Count < 7 Then ListHeaders()
 
         lvMSG.Left = 0
         txtMSG.Left = 0

@@ -108,7 +108,12 @@ Public Class frmSystemType
         ' GetDataSources polls the network and blocks the UI thread until it returns, hence the
         ' wait cursor.
         With System.Data.Sql.SqlDataSourceEnumerator.Instance
-            Dim dtSources = .GetDataSources()
+            Dim dtSources As New DataTable
+            ' Mono has no server enumeration: the list stays empty and the server is typed.
+            Try
+                dtSources = .GetDataSources()
+            Catch ex As NotImplementedException
+            End Try
 
             Dim dt As DataTable = New DataTable()
 

@@ -34,6 +34,7 @@ Public Class frmUpdUser
             ' Selecting from code does not raise SelectionChangeCommitted. The full name and
             ' stored fields stay empty until the user picks an entry.
             cmbUSERNAME.SelectedIndex = 0
+            cmbUSERNAME_SelectionChangeCommitted(cmbUSERNAME, EventArgs.Empty)
         End If
         ' OK stays off until the full name text changes.
         cmdOK.Enabled = False

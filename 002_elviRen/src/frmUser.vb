@@ -66,7 +66,7 @@ Public Class frmUser
         ' encrypted text.
         objUser.UserPwd = StringWithSingleQuote(EncryptText((Trim(txtUserPwd.Text))))
         ' Only the first-user setup marks the account as administrator.
-        objUser.ISAdmin = IIf(m_FirstUser, 1, 0)
+        objUser.ISAdmin = IIf(m_FirstUser Or (m_Change And CurrentUser.IsAdmin), 1, 0)
         ' A failed SaveValidated returns False before SaveUser is called, so nothing is stored.
         If Not objUser.SaveValidated(txtUserName) Then Exit Function
 
@@ -91,7 +91,7 @@ Public Class frmUser
             MsgBox("Insert User Name", MsgBoxStyle.Information)
             txtUserName.Focus()
         End If
-        If objCommon.CheckDuplicacy(gConnectionString, "tblUsers", "USER_NAME", sender.TEXT) Then
+        If Not m_Change AndAlso objCommon.CheckDuplicacy(gConnectionString, "tblUsers", "USER_NAME", sender.TEXT) Then
             MsgBox("Duplicate Name", MsgBoxStyle.Information)
             e.Cancel = True
             txtUserName.Focus()
@@ -151,10 +151,12 @@ Public Class frmUser
         Me.Close()
     End Sub
 
+    Private Sub frmUser_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' Mono validates the fields again on Close, and a name just saved then reads as a duplicate.
+        e.Cancel = False
+    End Sub
+
     Private Sub OKEnabled()
-        ' In change mode the OK button state is not recomputed from the fields, so it keeps the
-        ' value set in ShowForm.
-        If m_Change Then Exit Sub
         objUser.FullName = txtFullName.Text.Trim
         objUser.UserName = txtUserName.Text.Trim
         objUser.UserPwd = txtUserPwd.Text.Trim

@@ -475,6 +475,8 @@ Friend Module modGlobal
             '*************************************************************
             RegistrationDetails.FirstDate = Format(Now(), "yyyy-MM-dd")
             RegistrationDetails.LastDate = Format(DateAdd(DateInterval.Month, 6, Now()), "yyyy-MM-dd")
+            ' The key just written; left empty it would equal EncryptKey of an empty machine UUID.
+            RegistrationDetails.ProductKey = "DEMO"
 
             CommonDB.UpdateRegistrationDetails(gConnectionString, IIf(RegistrationDetails.Expired, EncryptText(1), EncryptText(0)), EncryptText("DEMO"), EncryptText(RegistrationDetails.ProductVersion), EncryptText(RegistrationDetails.FirstDate), EncryptText(RegistrationDetails.LastDate), IIf(RegistrationDetails.Restored, EncryptText(1), EncryptText(0)))
 

@@ -80,7 +80,12 @@ Public Class frmServer
 
         Dim Instances As SqlDataSourceEnumerator = SqlDataSourceEnumerator.Instance
         ' Network discovery can take several seconds, hence the wait cursor.
-        Dim dtServer As DataTable = Instances.GetDataSources()
+        Dim dtServer As New DataTable
+        ' Mono has no server enumeration: the list stays empty and the server is typed.
+        Try
+            dtServer = Instances.GetDataSources()
+        Catch ex As NotImplementedException
+        End Try
         Dim dtSerInstFormated As DataTable
         Dim drSerInst As DataRow
         Dim drNewRow As DataRow

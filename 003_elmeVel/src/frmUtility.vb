@@ -71,7 +71,12 @@ Public Class frmUtility
         Cursor.Current = Cursors.WaitCursor
         Dim dataSourceInstance As System.Data.Sql.SqlDataSourceEnumerator = _
             System.Data.Sql.SqlDataSourceEnumerator.Instance
-        Dim table As System.Data.DataTable = dataSourceInstance.GetDataSources()
+        Dim table As New System.Data.DataTable
+        ' Mono has no server enumeration: the list stays empty and the server is typed.
+        Try
+            table = dataSourceInstance.GetDataSources()
+        Catch ex As NotImplementedException
+        End Try
         Dim dtFinal As New System.Data.DataTable
         Dim dcInstanceName As New System.Data.DataColumn("SERVER_NAME", System.Type.GetType("System.String"))
         Dim dcServerName As New System.Data.DataColumn("INSTANCE_NAME", System.Type.GetType("System.String"))
@@ -269,7 +274,12 @@ Public Class frmUtility
         Cursor.Current = Cursors.WaitCursor
         Dim dataSourceInstance As System.Data.Sql.SqlDataSourceEnumerator = _
             System.Data.Sql.SqlDataSourceEnumerator.Instance
-        Dim table As System.Data.DataTable = dataSourceInstance.GetDataSources()
+        Dim table As New System.Data.DataTable
+        ' Mono has no server enumeration: the list stays empty and the server is typed.
+        Try
+            table = dataSourceInstance.GetDataSources()
+        Catch ex As NotImplementedException
+        End Try
         Dim dtFinal As New System.Data.DataTable
         Dim dcInstanceName As New System.Data.DataColumn("SERVER_NAME", System.Type.GetType("System.String"))
         Dim dcServerName As New System.Data.DataColumn("INSTANCE_NAME", System.Type.GetType("System.String"))
