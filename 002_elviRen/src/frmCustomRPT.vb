@@ -37,7 +37,7 @@ Public Class frmCustomRPT
         'SetStatus is in modGlobal to show Current Status of Child Form to elbeZa
         SetStatus(iStatus)
         'Necessary Statement for Form Validation
-        Me.ActiveControl.CausesValidation = True
+        If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.CausesValidation = True
     End Sub
 
     ''' <summary>

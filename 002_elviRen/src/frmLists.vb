@@ -26,7 +26,7 @@ Public Class frmLists
     Private Sub frmLists_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         'Set status for application
         SetStatus(iStatus)
-        ActiveControl.CausesValidation = True
+        If ActiveControl IsNot Nothing Then ActiveControl.CausesValidation = True
     End Sub
 
     Private Sub frmLists_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate

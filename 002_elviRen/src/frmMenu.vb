@@ -16,7 +16,7 @@ Public Class frmMenu
 #Region "Form Related Events"
     Private Sub frmMenu_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         SetStatus(iStatus)
-        Me.ActiveControl.CausesValidation = True
+        If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.CausesValidation = True
     End Sub
 
     Private Sub frmMenu_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate

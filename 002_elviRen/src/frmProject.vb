@@ -21,7 +21,7 @@ Public Class frmProject
     ''' </summary>
     Private Sub frmProject_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         If txtPrjDesc.Text <> "elviRen ERP" Then SetStatus(iStatus)
-        Me.ActiveControl.CausesValidation = True
+        If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.CausesValidation = True
     End Sub
 
     ''' <summary>

@@ -28,7 +28,7 @@ Public Class frmTable
 #Region "Form Specific Codes"
     Private Sub frmTable_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         SetStatus(iStatus)
-        Me.ActiveControl.CausesValidation = True
+        If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.CausesValidation = True
     End Sub
 
     Private Sub frmTable_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
