@@ -165,7 +165,7 @@ Public Class frmHelp
         m_OK = True
         ' Hiding ends ShowDialog but keeps the grid and its selection for ShowForm to read. m_OK,
         ' not the DialogResult, reports the choice.
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub dgvHelp_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvHelp.CellContentClick

@@ -138,8 +138,6 @@ Public Class frmMain
         ' On a failed login the handler returns early. Both menu strips stay hidden and objCommon
         ' stays Nothing. Every handler that uses objCommon depends on a successful login.
         If bLogin = False Then Exit Sub
-        ' Mono leaves a form disabled after modal dialogs shown from its own Load.
-        Me.Enabled = True
         stsUserLabel.Text = "User : " + CurrentUser.FullName
         objCommon = New Common
         Cursor.Current = Cursors.WaitCursor

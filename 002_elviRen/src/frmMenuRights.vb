@@ -115,7 +115,7 @@ Public Partial Class frmMenuRights
         ' Hide rather than Close, so ShowDialog returns to ShowForm while the check boxes still
         ' hold their values; ShowForm closes the form afterwards.
         m_OK = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub Checks(ByVal bAllValue As Boolean)

@@ -10,7 +10,7 @@ Public NotInheritable Class frmSplash
 
         If e.KeyCode = Keys.Escape Then
             frmMain.Show()
-            Me.Hide()
+            Me.Close()
         End If
 
         If e.KeyCode = Keys.F2 Then
@@ -169,7 +169,7 @@ Retry:
         ' Disabled first so the main window is shown only once.
         tmTimer.Enabled = False
         frmMain.Show()
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub GetSysConfig()

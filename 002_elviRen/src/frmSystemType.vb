@@ -87,7 +87,7 @@ Public Class frmSystemType
         If optServer.Checked Then
             m_OK = True
         End If
-        Me.Hide()
+        Me.Close()
     End Sub
 
     '- OK return True , Available => Enale OK

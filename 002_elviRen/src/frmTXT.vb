@@ -43,7 +43,7 @@ Public Class frmTXT
             m_OK = True
             ' The form is hidden, not closed, so ShowForm can still read the controls after
             ' ShowDialog returns.
-            Me.Hide()
+            Me.Close()
         Else
             MsgBox("Incorrect Syntax, use SELECT query or EXEC <STORED PROCEDURE>", MsgBoxStyle.Information)
             Me.txtTXT.Focus()

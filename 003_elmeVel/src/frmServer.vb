@@ -55,7 +55,7 @@ Public Class frmServer
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         m_OK = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>
