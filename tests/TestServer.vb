@@ -2,6 +2,9 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
 
+' The tests share modGlobal's state, the business layer's shared connection string and WinForms objects: one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Starts the SQL Server stand-in (stubs/SqlServer) once per test run on a free port with a fresh
 ''' temporary data folder, and stops it when the test process exits.
@@ -37,6 +40,38 @@ Public Module TestServer
         End Using
         Return ConnectionString(sName)
     End Function
+
+    ''' <summary>
+    ''' Creates a database as frmSystemType.CreateDB does: CREATE DATABASE, then the form's own 54 scripts
+    ''' (txtSqlText0 to txtSqlText53, read from a form instance) run in order on the new database. Returns its connection string.
+    ''' </summary>
+    Public Function NewSystemDatabase(ByVal sPrefix As String) As String
+        Dim sConnectionString = NewDatabase(sPrefix)
+        Using frmSQL As New elviRen.frmSystemType, cnConnection As New SqlConnection(sConnectionString)
+            cnConnection.Open()
+            For i = 0 To 53
+                Using cmdSQLCommand As New SqlCommand(frmSQL.Controls("txtSqlText" & i).Text, cnConnection)
+                    cmdSQLCommand.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Return sConnectionString
+    End Function
+
+    ''' <summary>
+    ''' Points elviRen's modGlobal (gConnectionString, ServerInfo) and the business layer's shared
+    ''' connection string at a database of this server, as frmSplash and frmLogin do.
+    ''' </summary>
+    Public Sub UseDatabase(ByVal sConnectionString As String)
+        Dim csbBuilder As New SqlConnectionStringBuilder(sConnectionString)
+        elviRen.modGlobal.gConnectionString = sConnectionString
+        elviRen.modGlobal.ServerInfo.ServerComputer = "localhost"
+        elviRen.modGlobal.ServerInfo.ServerName = csbBuilder.DataSource
+        elviRen.modGlobal.ServerInfo.UserName = csbBuilder.UserID
+        elviRen.modGlobal.ServerInfo.Password = csbBuilder.Password
+        elviRen.modGlobal.ServerInfo.DatabaseName = csbBuilder.InitialCatalog
+        elbeZa.BusinessLayer.Common.ConnectionString = sConnectionString
+    End Sub
 
     Private Sub Start()
         SyncLock m_Lock

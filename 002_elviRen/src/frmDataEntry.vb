@@ -163,7 +163,9 @@ Public Class frmDataEntry
         If FirstCTL Is Nothing Then Return
         FirstCTL.ENABLED = True
         FirstCTL.Focus()
+        bCancel = True      ' Mono validates FirstCTL while it still holds the focus
         frmMain.cmdAdd.Focus()
+        bCancel = False
 
         EmptyControls(Me)
         FirstCTL.Focus()
@@ -703,7 +705,7 @@ Public Class frmDataEntry
                     imgName = Environ("TEMP") & "\IMG" & Format(Now, "_ddMMyyyyHHmmss") & ".JPG"
                     Binary2Data(imgName, dtIMG.Rows(0)("IMG_DATA"))
                     obj.BackgroundImageLayout = ImageLayout.Stretch
-                    obj.BackgroundImage = New Bitmap(imgName)
+                    obj.BackgroundImage = New Bitmap(imgName.Replace("\", IO.Path.DirectorySeparatorChar))   ' Mono's GDI+ takes no "\" path
                 End If
                 Continue For
             End If
@@ -841,7 +843,7 @@ Public Class frmDataEntry
                         If Val(sender.TEXT) = 0 Or iStatus = 1 Then sender.TEXT = Val(dtW.Rows(0).Item(0).ToString)
                     Case "DATETIME"
                         If iStatus = 1 Then
-                            If IsDate(dtW.Rows(0).Item(0).ToString) Then sender.VALUE = Format(dtW.Rows(0).Item(0).ToString, "dd/MMM/yyyy")
+                            If IsDate(dtW.Rows(0).Item(0).ToString) Then sender.VALUE = Format(dtW.Rows(0).Item(0), "dd/MMM/yyyy")
                         End If
                     Case "YES/NO"
                         If iStatus = 1 Then sender.CHECKED = (dtW.Rows(0).Item(0).ToString.ToUpper = "TRUE")

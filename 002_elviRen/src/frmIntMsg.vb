@@ -12,6 +12,9 @@ Public Class frmIntMsg
     ''' </summary>
     Private Sub frmIntMsg_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         frmMain.pnlOperations.Visible = False
+        ' Mono gives a split panel's Width and Height as 0 until the form is visible, so the Resize
+        ' before Show leaves the list and the text 0 wide; they are sized again here.
+        ResizeCTL()
     End Sub
 
     ''' <summary>

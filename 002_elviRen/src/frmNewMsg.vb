@@ -4,6 +4,12 @@ Public Class frmNewMsg
 
     Dim objCommon As elbeZa.BusinessLayer.Common
     Dim m_OK As Boolean
+    ''' <summary>
+    ''' frmMain calls this on its active MDI child when the mouse moves over its button panel; under
+    ''' Mono that happens while this form opens. Nothing here depends on it.
+    ''' </summary>
+    Public Sub CancelStatus(ByVal bStatus As Boolean)
+    End Sub
     Private Sub frmNewMsg_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         frmMain.pnlOperations.Visible = False

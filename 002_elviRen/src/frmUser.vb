@@ -85,16 +85,15 @@ Public Class frmUser
 
     Private Sub txtUserName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtUserName.Validating
 
-        ' An empty name only shows a message. Only a duplicate sets e.Cancel, which holds focus in
+        ' An empty name or a duplicate shows a message and sets e.Cancel, which holds focus in
         ' the field.
         If sender.TEXT.ToString.Trim() = "" Then
             MsgBox("Insert User Name", MsgBoxStyle.Information)
-            txtUserName.Focus()
+            e.Cancel = True
         End If
         If Not m_Change AndAlso objCommon.CheckDuplicacy(gConnectionString, "tblUsers", "USER_NAME", sender.TEXT) Then
             MsgBox("Duplicate Name", MsgBoxStyle.Information)
             e.Cancel = True
-            txtUserName.Focus()
             Exit Sub
         End If
 
@@ -103,14 +102,16 @@ Public Class frmUser
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Close()
+        ' Under Mono, Close validates every field; a DialogResult closes the dialog as Windows does, without validating.
+        Me.DialogResult = DialogResult.Cancel
         Me.Dispose()
     End Sub
 
     Private Sub txtFullName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtFullName.Validating
         If sender.TEXT.ToString.Trim() = "" Then
             MsgBox("Insert Full Name", MsgBoxStyle.Information)
-            txtFullName.Focus()
+            ' e.Cancel keeps the focus in the field: under Mono a Focus() call here validates the field just entered, endlessly.
+            e.Cancel = True
         End If
 
     End Sub
@@ -118,7 +119,7 @@ Public Class frmUser
     Private Sub txtUserPwd_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtUserPwd.Validating
         If sender.TEXT.ToString.Trim() = "" Then
             MsgBox("Insert Password", MsgBoxStyle.Information)
-            txtUserPwd.Focus()
+            e.Cancel = True
         End If
     End Sub
 
@@ -148,15 +149,12 @@ Public Class frmUser
             MsgBox("Unsuccess", MsgBoxStyle.Information)
         End If
         ' The form closes whether the save succeeded or not.
-        Me.Close()
-    End Sub
-
-    Private Sub frmUser_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Mono validates the fields again on Close, and a name just saved then reads as a duplicate.
-        e.Cancel = False
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub OKEnabled()
+        ' ShowForm fills the boxes before ShowDialog raises Load, which creates objUser.
+        If objUser Is Nothing Then Exit Sub
         objUser.FullName = txtFullName.Text.Trim
         objUser.UserName = txtUserName.Text.Trim
         objUser.UserPwd = txtUserPwd.Text.Trim

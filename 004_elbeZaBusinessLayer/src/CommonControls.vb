@@ -107,6 +107,13 @@ Partial Public Class Common
     Public Sub LoadMenuFromMenu(ByVal sConnectionString As String, ByRef mnuMain As MainMenu, ByVal lPrjID As Long, _
                                 ByVal frm As Form, ByVal bPreview As Boolean)
         LoadMenu(sConnectionString, mnuMain, lPrjID, frm, bPreview)
+        ' An MDI child's menu is shown merged into its parent's. Mono makes that merged copy once,
+        ' so it is filled again here; otherwise the saved menu would not show until the form reopens.
+        If frm.MergedMenu IsNot Nothing AndAlso frm.MergedMenu IsNot mnuMain Then
+            frm.MergedMenu.MenuItems.Clear()
+            If frm.MdiParent.Menu IsNot Nothing Then frm.MergedMenu.MergeMenu(frm.MdiParent.Menu)
+            frm.MergedMenu.MergeMenu(mnuMain)
+        End If
     End Sub
 
     ''' <summary>
@@ -446,23 +453,13 @@ Partial Public Class Common
     ''' overwritten but can be renamed, so each replaced file is kept beside the new one as .old.
     ''' </summary>
     Public Sub UpdateProgram(ByVal dlgFolder As FolderBrowserDialog, ByRef bCpy As Boolean)
-        Dim sTarget As String
-
         bCpy = False
         dlgFolder.Description = "Select the folder of the new program files"
         If dlgFolder.ShowDialog <> DialogResult.OK Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
         Try
-            For Each sFile As String In Directory.GetFiles(dlgFolder.SelectedPath)
-                sTarget = Path.Combine(Application.StartupPath, Path.GetFileName(sFile))
-                File.Copy(sFile, sTarget & ".new", True)
-                If File.Exists(sTarget) Then
-                    If File.Exists(sTarget & ".old") Then File.Delete(sTarget & ".old")
-                    File.Move(sTarget, sTarget & ".old")
-                End If
-                File.Move(sTarget & ".new", sTarget)
-            Next
+            CopyProgramFiles(dlgFolder.SelectedPath, Application.StartupPath)
             bCpy = True
             Cursor.Current = Cursors.Default
             MsgBox("Program is updated successfully" & vbCrLf & "Start it again", MsgBoxStyle.Information)
@@ -470,6 +467,23 @@ Partial Public Class Common
             Cursor.Current = Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Copies the files of sFolder over sTargetFolder, keeping each replaced file as .old.
+    ''' </summary>
+    Private Sub CopyProgramFiles(ByVal sFolder As String, ByVal sTargetFolder As String)
+        Dim sTarget As String
+
+        For Each sFile As String In Directory.GetFiles(sFolder)
+            sTarget = Path.Combine(sTargetFolder, Path.GetFileName(sFile))
+            File.Copy(sFile, sTarget & ".new", True)
+            If File.Exists(sTarget) Then
+                If File.Exists(sTarget & ".old") Then File.Delete(sTarget & ".old")
+                File.Move(sTarget, sTarget & ".old")
+            End If
+            File.Move(sTarget & ".new", sTarget)
+        Next
     End Sub
 #End Region
 

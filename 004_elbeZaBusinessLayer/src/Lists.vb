@@ -144,7 +144,8 @@ Public Class Lists
 
     ''' <summary>
     ''' Inserts (LISTID 0) or updates the list (spIULists), then replaces its user defined values
-    ''' with those of XMLUDList (blank lines are left out). Returns the list's key as column ID.
+    ''' with those of XMLUDList, one a line (blank lines are left out). Returns the list's key as
+    ''' column ID.
     ''' </summary>
     Public Function SaveLists() As DataTable
         Dim objDAL As New elbeZa.DataLayer.DAL
@@ -169,11 +170,15 @@ Public Class Lists
 
         lstValues = ReadXMLRows(m_XMLUDList, "UDL", "UDL_VALUE")
         For Each dicValue As Dictionary(Of String, String) In lstValues
-            If dicValue("UDL_VALUE").Trim = "" Then Continue For
-            objDAL.ExecuteNonQuery(m_ConnectionString, "INSERT INTO tblListValues (LISTID, UDL_VALUE) VALUES (@LISTID, @UDL_VALUE)", _
-                                   CommandType.Text, New SqlParameter() { _
-                                   CreateParam("@LISTID", lListID), _
-                                   CreateParam("@UDL_VALUE", dicValue("UDL_VALUE").Trim)})
+            ' frmLists splits the text on vbCrLf; a text box under Mono ends its lines with vbLf
+            ' alone, so a row may still hold several lines: each line is a value of its own.
+            For Each sValue As String In dicValue("UDL_VALUE").Split(New String() {vbCrLf, vbLf, vbCr}, StringSplitOptions.None)
+                If sValue.Trim = "" Then Continue For
+                objDAL.ExecuteNonQuery(m_ConnectionString, "INSERT INTO tblListValues (LISTID, UDL_VALUE) VALUES (@LISTID, @UDL_VALUE)", _
+                                       CommandType.Text, New SqlParameter() { _
+                                       CreateParam("@LISTID", lListID), _
+                                       CreateParam("@UDL_VALUE", sValue.Trim)})
+            Next
         Next
 
         Return dtSaved

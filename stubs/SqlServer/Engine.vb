@@ -697,6 +697,14 @@ Public Module Engine
                     Dim sSQL = TranslateCreateView(st, i + 1, sName)
                     If sVerb = "ALTER" OrElse bOrAlter Then ExecSql(ctx.Open(), "DROP VIEW IF EXISTS " & QuoteName(sName))
                     ExecSql(ctx.Open(), sSQL)
+                    ' SQL Server refuses a view whose SELECT names an unknown table or column; SQLite
+                    ' keeps it, and every later look at the catalog fails on it.
+                    Try
+                        ExecSql(ctx.Open(), "SELECT * FROM " & QuoteName(sName) & " LIMIT 0")
+                    Catch ex As SqliteException
+                        ExecSql(ctx.Open(), "DROP VIEW IF EXISTS " & QuoteName(sName))
+                        Throw
+                    End Try
                 End If
             Case "INDEX", "UNIQUE", "CLUSTERED", "NONCLUSTERED"
                 If sVerb = "CREATE" Then ExecSql(ctx.Open(), TranslateCreateIndex(st))
@@ -845,9 +853,11 @@ Public Module Engine
         Using tx = c.BeginTransaction()
             Using cmd = c.CreateCommand()
                 cmd.Transaction = tx
+                ' Type codes without SQL Server's trailing blank: a compared literal gets COLLATE NOCASE,
+                ' which overrides the column's RTRIM, so [TYPE]='P' would not find 'P '.
                 cmd.CommandText = "DELETE FROM sys.databases; DELETE FROM sys.objects; DELETE FROM sys.parameters; DELETE FROM sys.columns;" &
-                    "INSERT INTO sys.objects SELECT name, id, 'P ', 'SQL_STORED_PROCEDURE', 1, 0 FROM __procs;" &
-                    "INSERT INTO sys.objects SELECT name, 100000 + rowid, CASE type WHEN 'view' THEN 'V ' ELSE 'U ' END, CASE type WHEN 'view' THEN 'VIEW' ELSE 'USER_TABLE' END, 1, 0 " &
+                    "INSERT INTO sys.objects SELECT name, id, 'P', 'SQL_STORED_PROCEDURE', 1, 0 FROM __procs;" &
+                    "INSERT INTO sys.objects SELECT name, 100000 + rowid, CASE type WHEN 'view' THEN 'V' ELSE 'U' END, CASE type WHEN 'view' THEN 'VIEW' ELSE 'USER_TABLE' END, 1, 0 " &
                     "FROM main.sqlite_master WHERE type IN ('table', 'view') AND name NOT LIKE 'sqlite\_%' ESCAPE '\' AND name NOT LIKE '\_\_%' ESCAPE '\'"
                 cmd.ExecuteNonQuery()
                 Dim lstDBs = m_SystemDBs.Concat(UserDatabases()).ToList()

@@ -1,0 +1,68 @@
+Imports System.Reflection
+Imports elbeZa.BusinessLayer
+
+''' <summary>
+''' Issues 4 and 7: backup through elmeVel's module (the business layer's Backup behind it) and the
+''' business layer's restore of a given backup file.
+''' </summary>
+Public Class BackupRestoreTests
+
+    Private Function CompanyName(ByVal sCS As String) As String
+        Dim objConfig As New SysConfig With {.ConnectionString = sCS}
+        objConfig.LoadSysConfig()
+        Return objConfig.CompName
+    End Function
+
+    ''' <summary>elmeVel's Backup returns the path of a backup file named after the database, and the file is there.</summary>
+    <Fact>
+    Public Sub Backup_FileExistsAtReturnedPath()
+        Dim sCS = NewSystemDatabase("bak")
+        elmeVel.modGlobal.ConnectionString = sCS
+        Dim sPath = elmeVel.modGlobal.Backup(elmeVel.modGlobal.ConnectionString)
+
+        Assert.StartsWith(New SqlConnectionStringBuilder(sCS).InitialCatalog & "_", Path.GetFileName(sPath))
+        Assert.EndsWith(".BAK", sPath)
+        Assert.True(File.Exists(sPath), sPath)
+        Assert.True(New FileInfo(sPath).Length > 0)
+    End Sub
+
+    ''' <summary>
+    ''' A backup restored over its database brings back a row changed after the backup. RestoreDB picks the
+    ''' file with a dialog and reports with a message box, so the test calls what it runs on the picked file.
+    ''' </summary>
+    <Fact>
+    Public Sub Restore_GivenFile_RowChangedAfterBackupIsBack()
+        Dim sCS = NewSystemDatabase("restore")
+        Dim objConfig As New SysConfig With {.ConnectionString = sCS, .CompName = "Before"}
+        objConfig.SaveSysConfig()
+        Dim objCommon As New Common
+        Dim sPath = objCommon.Backup(sCS)
+        objConfig.CompName = "After"
+        objConfig.SaveSysConfig()
+        Assert.Equal("After", CompanyName(sCS))
+
+        Common.ConnectionString = sCS
+        Dim miRestore = GetType(Common).GetMethod("RestoreDBFile", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Assert.True(CBool(miRestore.Invoke(objCommon, {Common.ConnectionString, New SqlConnectionStringBuilder(sCS).InitialCatalog, sPath})))
+        Assert.Equal("Before", CompanyName(sCS))
+    End Sub
+
+    ''' <summary>
+    ''' Update program: the files of the picked folder replace the program's, each old one kept as .old.
+    ''' UpdateProgram asks for the folder with a dialog, so the test calls the copy it runs on the folder.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdateProgram_CopiesFolderOverProgramFolder()
+        Dim sNew = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "upd" & Guid.NewGuid.ToString("N"))).FullName
+        Dim sProgram = Directory.CreateDirectory(Path.Combine(sNew, "program")).FullName
+        File.WriteAllText(Path.Combine(sNew, "elviRen.exe"), "new build")
+        File.WriteAllText(Path.Combine(sProgram, "elviRen.exe"), "old build")
+
+        Dim miCopy = GetType(Common).GetMethod("CopyProgramFiles", BindingFlags.NonPublic Or BindingFlags.Instance)
+        miCopy.Invoke(New Common, {sNew, sProgram})
+
+        Assert.Equal("new build", File.ReadAllText(Path.Combine(sProgram, "elviRen.exe")))
+        Assert.Equal("old build", File.ReadAllText(Path.Combine(sProgram, "elviRen.exe.old")))
+    End Sub
+
+End Class
