@@ -615,36 +615,36 @@ Public Class frmDataEntry
                         Select Case sFlag
                             Case "0" 'LE - for starting
                                 If IsDate(dtV.Rows(0).Item(0).ToString) Then
-                                    If sender.VALUE <= Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") Then Exit Try
-                                    MsgBox("The value must be less than and equal to <" & Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
+                                    If sender.VALUE <= Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") Then Exit Try
+                                    MsgBox("The value must be less than and equal to <" & Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
                                     e.Cancel = True
-                                    sender.VALUE = Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy")
+                                    sender.VALUE = Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy")
                                     sender.FOCUS
                                 End If
                             Case "1" 'LT
                                 If IsDate(dtV.Rows(0).Item(0).ToString) Then
-                                    If sender.VALUE < Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") Then Exit Try
-                                    MsgBox("The value must be less than <" & Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
+                                    If sender.VALUE < Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") Then Exit Try
+                                    MsgBox("The value must be less than <" & Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
                                     e.Cancel = True
-                                    sender.VALUE = Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy")
+                                    sender.VALUE = Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy")
                                     sender.Value = sender.Value.AddDays(-1)
                                     sender.FOCUS
                                 End If
                             Case "2" 'GT
                                 If IsDate(dtV.Rows(0).Item(0).ToString) Then
-                                    If sender.VALUE > Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") Then Exit Try
-                                    MsgBox("The value must be greater than <" & Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
+                                    If sender.VALUE > Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") Then Exit Try
+                                    MsgBox("The value must be greater than <" & Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
                                     e.Cancel = True
-                                    sender.VALUE = Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy")
+                                    sender.VALUE = Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy")
                                     sender.Value = sender.Value.AddDays(1)
                                     sender.FOCUS
                                 End If
                             Case "3" 'GE - for ending
                                 If IsDate(dtV.Rows(0).Item(0).ToString) Then
-                                    If sender.VALUE >= Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") Then Exit Try
-                                    MsgBox("The value must be greater than and equal to <" & Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
+                                    If sender.VALUE >= Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") Then Exit Try
+                                    MsgBox("The value must be greater than and equal to <" & Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy") & ">", MsgBoxStyle.Information)
                                     e.Cancel = True
-                                    sender.VALUE = Format(dtV.Rows(0).Item(0).ToString, "dd/MMM/yyyy")
+                                    sender.VALUE = Format(dtV.Rows(0).Item(0), "dd/MMM/yyyy")
                                     sender.FOCUS
                                 End If
                         End Select

@@ -85,6 +85,12 @@ Public Class frmSQL
     End Sub
 
     ''' <summary>
+    ''' frmMain calls this on its active MDI child when the mouse moves over its button panel; under
+    ''' Mono that can happen while this form opens. Nothing here depends on it.
+    ''' </summary>
+    Public Sub CancelStatus(ByVal bStatus As Boolean)
+    End Sub
+    ''' <summary>
     ''' Hides the main form's operations panel while this dialog has focus; Deactivate shows it
     ''' again.
     ''' </summary>

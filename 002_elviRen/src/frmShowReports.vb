@@ -7,6 +7,12 @@ Imports elbeZa.DataLayer
 
 Public Class frmShowReports
     Private m_SenderForm As Object
+    ''' <summary>
+    ''' frmMain calls this on its active MDI child when the mouse moves over its button panel; under
+    ''' Mono that can happen while this form opens. Nothing here depends on it.
+    ''' </summary>
+    Public Sub CancelStatus(ByVal bStatus As Boolean)
+    End Sub
     Private Sub frmShowReports_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         frmMain.pnlOperations.Visible = False
     End Sub
