@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
@@ -42,8 +41,7 @@ Public Class BackupRestoreTests
         Assert.Equal("After", CompanyName(sCS))
 
         Common.ConnectionString = sCS
-        Dim miRestore = GetType(Common).GetMethod("RestoreDBFile", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Assert.True(CBool(miRestore.Invoke(objCommon, {Common.ConnectionString, New SqlConnectionStringBuilder(sCS).InitialCatalog, sPath})))
+        Assert.True(CBool(CallPrivate(objCommon, "RestoreDBFile", Common.ConnectionString, New SqlConnectionStringBuilder(sCS).InitialCatalog, sPath)))
         Assert.Equal("Before", CompanyName(sCS))
     End Sub
 
@@ -58,8 +56,7 @@ Public Class BackupRestoreTests
         File.WriteAllText(Path.Combine(sNew, "elviRen.exe"), "new build")
         File.WriteAllText(Path.Combine(sProgram, "elviRen.exe"), "old build")
 
-        Dim miCopy = GetType(Common).GetMethod("CopyProgramFiles", BindingFlags.NonPublic Or BindingFlags.Instance)
-        miCopy.Invoke(New Common, {sNew, sProgram})
+        CallPrivate(New Common, "CopyProgramFiles", sNew, sProgram)
 
         Assert.Equal("new build", File.ReadAllText(Path.Combine(sProgram, "elviRen.exe")))
         Assert.Equal("old build", File.ReadAllText(Path.Combine(sProgram, "elviRen.exe.old")))

@@ -31,8 +31,8 @@ Public Class frmUpdUser
         objCommon = New Common
         LoadCombo()
         If cmbUSERNAME.Items.Count > 0 Then
-            ' Selecting from code does not raise SelectionChangeCommitted. The full name and
-            ' stored fields stay empty until the user picks an entry.
+            ' Selecting from code does not raise SelectionChangeCommitted, so the entry shown is
+            ' loaded here.
             cmbUSERNAME.SelectedIndex = 0
             cmbUSERNAME_SelectionChangeCommitted(cmbUSERNAME, EventArgs.Empty)
         End If

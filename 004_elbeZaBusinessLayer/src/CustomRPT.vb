@@ -130,11 +130,9 @@ Public Class CustomRPT
     Public Function SaveCustomRPT() As DataTable
         Dim objDAL As New elbeZa.DataLayer.DAL
         Dim dtSaved As DataTable
-        Dim dtStored As DataTable
         Dim lCRID As Long
         Dim lPrmID As Long
         Dim lstParams As List(Of Dictionary(Of String, String))
-        Dim lstKeep As New List(Of Long)
         Dim sSQL As String
 
         dtSaved = RunProcedure(m_ConnectionString, "spIUCustomRPTs", _
@@ -148,18 +146,7 @@ Public Class CustomRPT
         lCRID = CLng(Val(dtSaved.Rows(0)("ID").ToString))
 
         lstParams = ReadXMLRows(m_XMLString, "CustomRPTs", sParamAttributes)
-        For Each dicParam As Dictionary(Of String, String) In lstParams
-            lstKeep.Add(CLng(Val(dicParam("ID"))))
-        Next
-
-        dtStored = RunText(m_ConnectionString, "SELECT ID FROM tblCRParameters WHERE CRID = @CRID", CreateParam("@CRID", lCRID))
-        For Each drStored As DataRow In dtStored.Rows
-            lPrmID = CLng(Val(drStored("ID").ToString))
-            If Not lstKeep.Contains(lPrmID) Then
-                objDAL.ExecuteNonQuery(m_ConnectionString, "DELETE FROM tblCRParameters WHERE ID = @ID", CommandType.Text, _
-                                       New SqlParameter() {CreateParam("@ID", lPrmID)})
-            End If
-        Next
+        DeleteUnlisted(m_ConnectionString, "tblCRParameters", "CRID", lCRID, lstParams)
 
         For Each dicParam As Dictionary(Of String, String) In lstParams
             lPrmID = CLng(Val(dicParam("ID")))

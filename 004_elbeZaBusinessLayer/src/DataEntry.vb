@@ -256,10 +256,8 @@ Public Class DataEntry
     ''' and each is searched for FLDValue. One row with the Boolean column isTransaction.
     ''' </summary>
     Public Function CheckTransaction() As DataTable
-        Dim objDAL As New elbeZa.DataLayer.DAL
         Dim dtRefs As DataTable
         Dim dtResult As New DataTable
-        Dim objCount As Object
         Dim bUsed As Boolean = False
 
         dtRefs = RunProcedure(m_ConnectionString, "spGetIsTransaction", _
@@ -268,10 +266,9 @@ Public Class DataEntry
                               CreateParam("@m_PRJID", m_prjID))
 
         For Each drRef As DataRow In dtRefs.Rows
-            objCount = objDAL.GenerateScaler(m_ConnectionString, _
-                        "SELECT COUNT(*) FROM " & QuoteName(drRef("REF_TABLE").ToString) & " WHERE " & QuoteName(drRef("REF_FIELD").ToString) & " = @VALUE", _
-                        CommandType.Text, New SqlParameter() {CreateParam("@VALUE", m_FLDValue)})
-            If Not objCount Is Nothing AndAlso Not IsDBNull(objCount) AndAlso Val(objCount.ToString) > 0 Then
+            If AnyRow(m_ConnectionString, _
+                      "SELECT COUNT(*) FROM " & QuoteName(drRef("REF_TABLE").ToString) & " WHERE " & QuoteName(drRef("REF_FIELD").ToString) & " = @VALUE", _
+                      CreateParam("@VALUE", m_FLDValue)) Then
                 bUsed = True
                 Exit For
             End If

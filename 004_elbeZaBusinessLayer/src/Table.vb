@@ -140,15 +140,8 @@ Public Class Table
     ''' by one of the system's procedures or views.
     ''' </summary>
     Public Function TableDuplicacy(ByVal sConnectionString As String, ByVal sTblDesc As String) As Boolean
-        Dim objDAL As New elbeZa.DataLayer.DAL
-        Dim objCount As Object
-
         If ValueExists(sConnectionString, "tblTables", "tblDesc", sTblDesc) Then Return True
-
-        objCount = objDAL.GenerateScaler(sConnectionString, "SELECT COUNT(*) FROM sys.objects WHERE name = @NAME", CommandType.Text, _
-                                         New SqlParameter() {CreateParam("@NAME", sTblDesc)})
-        If objCount Is Nothing OrElse IsDBNull(objCount) Then Return False
-        Return Val(objCount.ToString) > 0
+        Return AnyRow(sConnectionString, "SELECT COUNT(*) FROM sys.objects WHERE name = @NAME", CreateParam("@NAME", sTblDesc))
     End Function
 
     ''' <summary>
@@ -157,25 +150,11 @@ Public Class Table
     Private Sub SaveFields(ByVal lTblID As Long)
         Dim objDAL As New elbeZa.DataLayer.DAL
         Dim lstFields As List(Of Dictionary(Of String, String))
-        Dim lstKeep As New List(Of Long)
-        Dim dtStored As DataTable
         Dim lFldID As Long
         Dim sSQL As String
 
         lstFields = ReadXMLRows(m_XMLString, "Tables", sFieldAttributes)
-        For Each dicField As Dictionary(Of String, String) In lstFields
-            lstKeep.Add(CLng(Val(dicField("ID"))))
-        Next
-
-        ' Fields removed from the list on the form lose their row.
-        dtStored = RunText(m_ConnectionString, "SELECT ID FROM tblFields WHERE TBLID = @TBLID", CreateParam("@TBLID", lTblID))
-        For Each drStored As DataRow In dtStored.Rows
-            lFldID = CLng(Val(drStored("ID").ToString))
-            If Not lstKeep.Contains(lFldID) Then
-                objDAL.ExecuteNonQuery(m_ConnectionString, "DELETE FROM tblFields WHERE ID = @ID", CommandType.Text, _
-                                       New SqlParameter() {CreateParam("@ID", lFldID)})
-            End If
-        Next
+        DeleteUnlisted(m_ConnectionString, "tblFields", "TBLID", lTblID, lstFields)
 
         For Each dicField As Dictionary(Of String, String) In lstFields
             lFldID = CLng(Val(dicField("ID")))

@@ -98,9 +98,7 @@ Friend Module modBusinessLayer
     ''' </summary>
     Friend Function ValueExists(ByVal sConnectionString As String, ByVal sTable As String, ByVal sField As String, _
                                 ByVal sValue As String, Optional ByVal sIDFld As String = "", Optional ByVal lOwnID As Long = 0) As Boolean
-        Dim objDAL As New elbeZa.DataLayer.DAL
         Dim sSQL As String
-        Dim objCount As Object
         Dim lstParam As New List(Of SqlParameter)
 
         sSQL = "SELECT COUNT(*) FROM " & QuoteName(sTable) & " WHERE " & QuoteName(sField) & " = @VALUE"
@@ -110,11 +108,47 @@ Friend Module modBusinessLayer
             lstParam.Add(CreateParam("@OWN_ID", lOwnID))
         End If
 
-        objCount = objDAL.GenerateScaler(sConnectionString, sSQL, CommandType.Text, lstParam.ToArray)
+        Return AnyRow(sConnectionString, sSQL, lstParam.ToArray)
+    End Function
 
+    ''' <summary>
+    ''' True when the SELECT COUNT(*) text sSQL counts one row or more; False also when it failed
+    ''' (the data layer has shown the error).
+    ''' </summary>
+    Friend Function AnyRow(ByVal sConnectionString As String, ByVal sSQL As String, ByVal ParamArray pParam() As SqlParameter) As Boolean
+        Dim objDAL As New elbeZa.DataLayer.DAL
+        Dim objCount As Object
+
+        objCount = objDAL.GenerateScaler(sConnectionString, sSQL, CommandType.Text, pParam)
         If objCount Is Nothing OrElse IsDBNull(objCount) Then Return False
         Return Val(objCount.ToString) > 0
     End Function
+
+    ''' <summary>
+    ''' Reads the ID of each XML row and deletes the rows of sTable under parent lParentID (column
+    ''' sParentFld) whose ID is not among them: rows removed from the list on the form.
+    ''' </summary>
+    Friend Sub DeleteUnlisted(ByVal sConnectionString As String, ByVal sTable As String, ByVal sParentFld As String, _
+                              ByVal lParentID As Long, ByVal lstRows As List(Of Dictionary(Of String, String)))
+        Dim objDAL As New elbeZa.DataLayer.DAL
+        Dim lstKeep As New List(Of Long)
+        Dim dtStored As DataTable
+        Dim lID As Long
+
+        For Each dicRow As Dictionary(Of String, String) In lstRows
+            lstKeep.Add(CLng(Val(dicRow("ID"))))
+        Next
+
+        dtStored = RunText(sConnectionString, "SELECT ID FROM " & QuoteName(sTable) & " WHERE " & QuoteName(sParentFld) & " = @PARENT_ID", _
+                           CreateParam("@PARENT_ID", lParentID))
+        For Each drStored As DataRow In dtStored.Rows
+            lID = CLng(Val(drStored("ID").ToString))
+            If Not lstKeep.Contains(lID) Then
+                objDAL.ExecuteNonQuery(sConnectionString, "DELETE FROM " & QuoteName(sTable) & " WHERE ID = @ID", CommandType.Text, _
+                                       New SqlParameter() {CreateParam("@ID", lID)})
+            End If
+        Next
+    End Sub
 
     ''' <summary>
     ''' A table or column name bracket-quoted for a SQL text: "a]b" becomes "[a]]b]".
