@@ -128,4 +128,35 @@ Public Class ProjectMenuTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Issue 10: the Project > Open picker (frmHelp over a hidden numeric prjID, as frmMain calls it) filtered
+    ''' as the user types: the filter stays on Project Name, keeps the matching rows, and OK returns the picked row.
+    ''' </summary>
+    <Fact>
+    Public Sub Picker_TypingFiltersTheVisibleColumn()
+        Dim sCS = NewSystemDatabase("pick")
+        SaveProject(sCS, "Inventory")
+        SaveProject(sCS, "Pay Slips")
+        Dim lPayroll = SaveProject(sCS, "Payroll")
+        Dim parameters() As SqlParameter = {New SqlParameter("@m_SQL", "SELECT prjID,prjDesc AS [Project Name] FROM tblProjects ORDER BY prjDesc")}
+        Dim bOK As Boolean = False, sID As String = "", sName As String = ""
+        Dim iPay As Integer = -1
+
+        Dim frm As New elviRen.frmHelp
+        WhileShown(frm, Sub() frm.ShowForm(sCS, "spRunQuery", bOK, sID, 0, parameters, 0, -1, -1, -1, -1, sName, 1),
+                   Sub()
+                       For Each sText In {"P", "Pa", "Pay"}
+                           frm.txtFilter.Text = sText
+                       Next
+                       iPay = frm.dgvHelp.RowCount
+                       Assert.Equal("Filter by Project Name", frm.lblFilter.Text)
+                       frm.txtFilter.Text = "Payr"
+                       CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
+                   End Sub)
+
+        Assert.Equal(2, iPay)
+        Assert.True(bOK)
+        Assert.Equal({lPayroll.ToString, "Payroll"}, {sID, sName})
+    End Sub
+
 End Class

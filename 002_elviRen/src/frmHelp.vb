@@ -18,7 +18,7 @@ Public Class frmHelp
     Private hCOL3 As Integer
     Private hCOL4 As Integer
     Private hCOL5 As Integer
-    Private cCOL As Integer
+    Private cCOL As Integer = -1
 
     Private Sub frmHelp_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
 
@@ -204,9 +204,9 @@ Public Class frmHelp
         If hCOL5 >= 0 Then dgvHelp.Columns(hCOL5).Visible = False
 
 
-        If bChange Then
+        If bChange And cCOL >= 0 Then
             ' cCOL holds the column picked by a header click, so the choice survives each reload.
-            ' It is 0 until a header is clicked.
+            ' It is -1 until a header is clicked, and the first visible column stays the filter column.
             sColumnHDR = dgvHelp.Columns(cCOL).HeaderText
             lblFilter.Text = "Filter by " & sColumnHDR
         Else
