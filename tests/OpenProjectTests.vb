@@ -123,6 +123,17 @@ Public Class OpenProjectTests
             Assert.True(frm.GoSave())
             Assert.Equal(File.ReadAllBytes(sImage), Query("SELECT IMG_DATA FROM TBLIMAGES WHERE FLD_NAME = 'NAME' AND FLD_VALUE = 'Ann' AND UPD_FLD = 'PHOTO'").Rows(0)(0))
             Assert.NotNull(CType(Input(frm, "PHOTO"), PictureBox).BackgroundImage)
+
+            ' Issue 11: another row loaded (Last), edited and saved without a picture gets none; one chosen while editing is its own
+            AddCustomer("Bob", 1, False)
+            frm.GoLast()
+            SetPrivate(frm, "iStatus", 2)
+            Assert.True(frm.GoSave())
+            Assert.Equal(0, Query("SELECT * FROM TBLIMAGES WHERE FLD_VALUE = 'Bob'").Rows.Count)
+            SetPrivate(frm, "iStatus", 2)
+            frm.GetNextControl(Input(frm, "PHOTO"), True).Tag = sImage
+            Assert.True(frm.GoSave())
+            Assert.Equal(1, Query("SELECT * FROM TBLIMAGES WHERE FLD_VALUE = 'Bob'").Rows.Count)
         End Using
     End Sub
 

@@ -701,6 +701,7 @@ Public Class frmDataEntry
                 dtIMG = objCommon.GetData(gConnectionString)
 
                 obj.BackgroundImage = Nothing
+                Me.GetNextControl(obj, True).Tag = ""
                 If dtIMG.Rows.Count > 0 Then
                     imgName = Environ("TEMP") & "\IMG" & Format(Now, "_ddMMyyyyHHmmss") & ".JPG"
                     Binary2Data(imgName, dtIMG.Rows(0)("IMG_DATA"))
