@@ -585,6 +585,13 @@ Public Class frmMain
 
     Private Sub mnuServerInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuServerInfo.Click
         frmServer.ShowForm(False)
+        ' As the splash's link: the connection follows the server information (Cancel leaves it as it was).
+        If ServerInfo.UserName.Trim = "" Then
+            gConnectionString = "Data Source=" & ServerInfo.ServerName & ";Initial Catalog=" & ServerInfo.DatabaseName & ";Integrated Security=SSPI;"
+        Else
+            gConnectionString = "Data Source=" & ServerInfo.ServerName & ";Initial Catalog=" & ServerInfo.DatabaseName & ";User ID=" & ServerInfo.UserName & ";Password=" & ServerInfo.Password & ";"
+        End If
+        Common.ConnectionString = gConnectionString
     End Sub
 
     Private Sub mnuHowToUse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHowToUse.Click
