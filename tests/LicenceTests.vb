@@ -45,7 +45,11 @@ Public Class LicenceTests
         Directory.CreateDirectory(sFolder)
         elviRen.modGlobal.gAppPath = sFolder
         elviRen.modGlobal.objGrad = New elviRen.clsGradient
-        elviRen.modGlobal.MachineInfo.UUID = "THIS-MACHINE"
+        ' Issue 13: the machine key comes from GetMachineInfo's WMI query (stubs/WMI): this machine's /etc/machine-id
+        elviRen.modGlobal.MachineInfo = Nothing
+        elviRen.modGlobal.GetMachineInfo()
+        Dim sUUID = elviRen.modGlobal.MachineInfo.UUID
+        Assert.Equal(New Guid(File.ReadAllText("/etc/machine-id").Trim), New Guid(sUUID))
         elviRen.modGlobal.RegistrationDetails = New elviRen.modGlobal.tRegDtl With {.FirstDate = "2024-01-01", .LastDate = "2024-07-01", .ProductVersion = "1.1"}
         elviRen.modGlobal.ProgramInfo.IsValidKey = False
         Dim sMsg As String = Nothing
@@ -60,7 +64,8 @@ Public Class LicenceTests
         Assert.Contains("File : " & sFolder, sMsg)
         Dim xRow = XDocument.Load(sFile).Root.Element("Rows").Element("Row")
         Dim sValues = Enumerable.Range(1, 8).Select(Function(i) elviRen.modGlobal.DecryptText(xRow.Attribute("F" & i).Value).ToString).ToArray
-        Assert.Equal({"0", elviRen.modGlobal.EncryptKey("THIS-MACHINE"), "2024-01-01", "2024-07-01", "1.1", "NEW", "elviRen", "0"}, sValues)
+        Assert.Equal({"0", elviRen.modGlobal.EncryptKey(sUUID), "2024-01-01", "2024-07-01", "1.1", "NEW", "elviRen", "0"}, sValues)
+        Assert.NotEqual("", sValues(1))
         Directory.Delete(sFolder, True)
     End Sub
 
