@@ -662,7 +662,8 @@ Friend Module modGlobal
             End If
         End If
 
-        sMsg = "Ooops !!!" & vbCrLf & "This key is wrong." & IIf(Val(uuid) > 1, vbCrLf & "This key is expired, renew it", "")
+        ' Val reads only the UUID's leading number: a "D" or "E" after it would be read as an exponent (3D1219... overflows).
+        sMsg = "Ooops !!!" & vbCrLf & "This key is wrong." & IIf(Val(Split(Replace(uuid, "E", "D"), "D")(0)) > 1, vbCrLf & "This key is expired, renew it", "")
 
         If ProgramInfo.IsValidKey And ProgramInfo.IsFullVersion Then
             sMsg = "Congratulation !!!" & vbCrLf & "You get full version." & vbCrLf & "Restart this software on all computers"
