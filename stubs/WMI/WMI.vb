@@ -67,11 +67,14 @@ Public Module WMI
             Return FileText("/sys/class/dmi/id/" & sName)
         End Function
 
+        ''' <summary>
+        ''' A file's text, trimmed, or an empty string when it cannot be read.
+        ''' </summary>
         Private Shared Function FileText(ByVal sPath As String) As String
             Try
                 Return File.ReadAllText(sPath).Trim
             Catch ex As Exception
-                ' Missing, or readable by root only.
+                ' Missing, or readable by root only (product_serial).
                 Return ""
             End Try
         End Function
