@@ -2,7 +2,7 @@ Imports elbeZa.DataLayer
 
 ''' <summary>
 ''' The first commit's DAL against the SQL Server stand-in: one test a job, then the rules the
-''' program rests on. Only valid SQL goes through DAL, which shows a message box on any error.
+''' program rests on. DAL shows a message box on any error: failing calls run in ClosingMessageBoxes.
 ''' </summary>
 Public Class DalTests
     Private ReadOnly objDAL As New DAL
@@ -42,6 +42,24 @@ Public Class DalTests
         Assert.True(rdr.Read())
         rdr.Close()
         Assert.Equal(ConnectionState.Closed, cnn.State)
+    End Sub
+
+    ''' <summary>
+    ''' Issue 19: a reader that fails once its connection is open (here on a parameter still held by another command)
+    ''' gives the connection back: the pool holds one connection here, and the next call gets it.
+    ''' </summary>
+    <Fact>
+    Public Sub GenerateSQLDataReader_Failing_GivesItsConnectionBack()
+        Dim sCS = Seed() & "Max Pool Size=1;Connect Timeout=3;"
+        Dim prmHeld As New SqlParameter("@Name", "abc")
+        Call New SqlCommand().Parameters.Add(prmHeld)
+        Dim objCount As Object = Nothing
+        Dim lstMsg = ClosingMessageBoxes(Sub()
+                                             Assert.Null(objDAL.GenerateSQLDataReader(sCS, "SELECT ID FROM tblItems WHERE NAME = @Name", CommandType.Text, {prmHeld}))
+                                             objCount = objDAL.GenerateScaler(sCS, "SELECT COUNT(*) FROM tblItems", CommandType.Text)
+                                         End Sub)
+        Assert.Single(lstMsg)
+        Assert.Equal(2L, objCount)
     End Sub
 
     <Fact>

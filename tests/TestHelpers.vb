@@ -54,4 +54,25 @@ Public Module TestHelpers
         If exFirst IsNot Nothing Then Throw New InvalidOperationException(exFirst.Message, exFirst)
     End Sub
 
+    ''' <summary>
+    ''' Runs actWork and closes each message box it shows as its OK button does; returns their texts in order.
+    ''' </summary>
+    Public Function ClosingMessageBoxes(ByVal actWork As Action) As List(Of String)
+        Dim lstTexts As New List(Of String)
+        Dim tmrClose As New Timer With {.Interval = 50}
+        AddHandler tmrClose.Tick, Sub(sender, e)
+                                      For Each frmBox In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
+                                          lstTexts.Add(CStr(frmBox.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frmBox)))
+                                          frmBox.DialogResult = DialogResult.OK
+                                      Next
+                                  End Sub
+        tmrClose.Start()
+        Try
+            actWork()
+        Finally
+            tmrClose.Dispose()
+        End Try
+        Return lstTexts
+    End Function
+
 End Module

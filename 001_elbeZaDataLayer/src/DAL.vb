@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 ''' <summary>
 ''' Each call opens its own connection from the given string. Every method except
-''' GenerateSQLDataReader closes it before returning. Errors are shown in a message box and never
-''' rethrown, so callers only see a fallback result.
+''' GenerateSQLDataReader closes it before returning; that one too when it fails. Errors are
+''' shown in a message box and never rethrown, so callers only see a fallback result.
 ''' </summary>
 Public Class DAL
 #Region "Public Methods"
@@ -104,6 +104,8 @@ Public Class DAL
         Catch ex As Exception
             MsgBox(ex.Message())
         Finally
+            ' As in GenerateDataTable: the caller's parameters are detached for a later call.
+            If mSqlCommand IsNot Nothing Then mSqlCommand.Parameters.Clear()
             If mSqlConnection IsNot Nothing Then mSqlConnection.Close() ' Close the connection instance
             mSqlDataAdapter = Nothing
             mSqlCommand = Nothing
@@ -148,6 +150,8 @@ Public Class DAL
             mSQLDataReader = mSqlCommand.ExecuteReader(CommandBehavior.CloseConnection)
 
         Catch ex As Exception
+            ' No reader took the connection over, so it is closed here.
+            If mSQLConnection IsNot Nothing Then mSQLConnection.Close()
             MsgBox(ex.Message())
         Finally
             mSqlCommand = Nothing
