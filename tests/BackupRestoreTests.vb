@@ -26,6 +26,31 @@ Public Class BackupRestoreTests
     End Sub
 
     ''' <summary>
+    ''' Issue 18: elmeVel's database lists, on the Backup and the Restore tab, are read from the server each time they
+    ''' open, and each read gives its connection back: more openings than a connection pool holds (100) all list.
+    ''' </summary>
+    <Fact>
+    Public Sub Utility_DatabaseListsOpenedOften_EachGivesItsConnectionBack()
+        Dim sDB = New SqlConnectionStringBuilder(NewSystemDatabase("util")).InitialCatalog
+        Using frm As New elmeVel.frmUtility
+            For Each ctlServer In {frm.cmbServerNameBackup, frm.cmbServerNameRestore}
+                ctlServer.Text = "localhost," & TestServer.Port
+            Next
+            frm.txtUserNameBackup.Text = "sa"
+            frm.txtUserPwdBackup.Text = "elviRen"
+            frm.txtUserNameRestore.Text = "sa"
+            frm.txtUserPwdRestore.Text = "elviRen"
+            For i = 0 To 100
+                CallPrivate(frm, "cmbDBNameBackup_DropDown", frm.cmbDBNameBackup, EventArgs.Empty)
+                CallPrivate(frm, "cmbDBNameRestore_DropDown", frm.cmbDBNameRestore, EventArgs.Empty)
+            Next
+            For Each cmbList In {frm.cmbDBNameBackup, frm.cmbDBNameRestore}
+                Assert.Contains(sDB, CType(cmbList.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("NAME").ToString))
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A backup restored over its database brings back a row changed after the backup. RestoreDB picks the
     ''' file with a dialog and reports with a message box, so the test calls what it runs on the picked file.
     ''' </summary>

@@ -119,7 +119,8 @@ Public Class frmServer
             drNewRow = dtSerInstFormated.Rows.Add
 
             dcName = drSerInst("ServerName")
-            dcInstance = drSerInst("InstanceName")
+            ' A default instance has a null name; ToString gives "" for it.
+            dcInstance = drSerInst("InstanceName").ToString
             dcHuman = dcName
 
             ' A default instance shows as the bare server name, a named one as "server\instance";
@@ -150,6 +151,8 @@ Public Class frmServer
         m_ServerName = ServerInfo.ServerComputer
         cmbServerName.Text = ServerInfo.ServerName
         txtUserName.Text = ServerInfo.UserName
+        ' Shown masked, so OK keeps the saved password unless the user types another.
+        txtUserPwd.Text = ServerInfo.Password
         RefreshDB()
         ' RefreshDB must run first: the database list is DropDownList, so this text only sticks if
         ' it matches a loaded item.
@@ -190,8 +193,7 @@ Public Class frmServer
                 txtUserName.Text.Trim & _
                 ";Password=" & txtUserPwd.Text.Trim & ";"
 
-                ' At load the password box is still empty, so the saved password is used; on
-                ' drop-down the typed one is used.
+                ' At load the saved password is used; on drop-down the one in the box.
                 If bDropDown = False Then
                     strConn = "Data Source=" & _
                     cmbServerName.Text & _
@@ -234,8 +236,9 @@ Public Class frmServer
             If con IsNot Nothing Then con.Dispose()
             con = Nothing
         End Try
-        ' With no rows the previous list stays bound; on a SQL error it was already cleared above.
+        ' With no rows the previous server's list is cleared too; on a SQL error it was already.
         If dtDatabase.Rows.Count = 0 Then
+            cmbDBName.DataSource = Nothing
             Exit Sub
         End If
         cmbDBName.DataSource = dtDatabase

@@ -128,6 +128,7 @@ Public Class frmUtility
 
     Private Sub RefreshDBBackup()
         Dim dt As DataTable = Nothing
+        Dim oConnection As SqlConnection = Nothing
         If cmbServerNameBackup.Text.Trim = "" Then
             Exit Sub
         End If
@@ -137,7 +138,7 @@ Public Class frmUtility
             dt = New DataTable
 
             '// Moving to found SQL database
-            Dim oConnection As New SqlConnection
+            oConnection = New SqlConnection
             Dim oCommand As New SqlCommand
             Dim conString As String
 
@@ -165,12 +166,14 @@ Public Class frmUtility
             cmbServerNameBackup.Focus()
         Finally
             Cursor.Current = Cursors.Default
+            ' Closed whether or not the query ran, so each drop-down gives its connection back.
+            If oConnection IsNot Nothing Then oConnection.Dispose()
         End Try
 
         ' After a SqlException, dt is still the empty table created in the Try, so this exits with
-        ' the list already cleared. With no user databases, the list keeps whatever it was bound
-        ' to before.
+        ' the list already cleared. With no user databases, the previous server's list is cleared.
         If dt.Rows.Count = 0 Then
+            cmbDBNameBackup.DataSource = Nothing
             Exit Sub
         End If
 
@@ -324,6 +327,7 @@ Public Class frmUtility
     ''' </summary>
     Private Sub RefreshDBRestore()
         Dim dt As DataTable = Nothing
+        Dim oConnection As SqlConnection = Nothing
         If cmbServerNameRestore.Text.Trim = "" Then
             Exit Sub
         End If
@@ -333,7 +337,7 @@ Public Class frmUtility
             dt = New DataTable
 
             '// Moving to found SQL database
-            Dim oConnection As New SqlConnection
+            oConnection = New SqlConnection
             Dim oCommand As New SqlCommand
             Dim conString As String
 
@@ -357,9 +361,12 @@ Public Class frmUtility
             cmbServerNameRestore.Focus()
         Finally
             Cursor.Current = Cursors.Default
+            ' Closed whether or not the query ran, so each drop-down gives its connection back.
+            If oConnection IsNot Nothing Then oConnection.Dispose()
         End Try
 
         If dt.Rows.Count = 0 Then
+            cmbDBNameRestore.DataSource = Nothing
             Exit Sub
         End If
 
