@@ -49,4 +49,49 @@ Public Class FirstRunTests
         Assert.Null(Login(sCS, "admin", ""))
     End Sub
 
+    ''' <summary>
+    ''' Issue 17: Type of System in server mode (as F2 on the splash opens it): OK waits for Available; a setup that
+    ''' then fails on the server (the password changed after the check) shows the server's message and is not kept.
+    ''' </summary>
+    <Fact>
+    Public Sub SystemType_ServerSetup_OKWaitsForAvailable_FailedSetupNotKept()
+        Dim sTitle = elviRen.My.Application.Info.Title
+        Dim sSavedDB = GetSetting(sTitle, "Properties", "DatabaseName", "")
+        Dim sNewDB = "setup_" & Guid.NewGuid.ToString("N")
+        Dim bOK As Boolean = True, bOKAtOpen As Boolean, bOKAfterCheck As Boolean
+        Dim lstMsg As List(Of String)
+        Using frm As New elviRen.frmSystemType
+            lstMsg = ClosingMessageBoxes(Sub() WhileShown(frm, Sub() frm.ShowForm(True, bOK),
+                                                          Sub()
+                                                              bOKAtOpen = frm.cmdOK.Enabled
+                                                              frm.cmbServerName.Text = "localhost," & TestServer.Port
+                                                              frm.txtUserName.Text = "sa"
+                                                              frm.txtUserPwd.Text = "elviRen"
+                                                              frm.txtDBName.Text = sNewDB
+                                                              CallPrivate(frm, "cmdAvailable_Click", frm.cmdAvailable, EventArgs.Empty)
+                                                              bOKAfterCheck = frm.cmdOK.Enabled
+                                                              frm.txtUserPwd.Text = "changed"
+                                                              CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
+                                                          End Sub))
+        End Using
+        Assert.False(bOKAtOpen)
+        Assert.True(bOKAfterCheck)
+        Assert.False(bOK)
+        Assert.Contains("Login failed", lstMsg.Single)
+        Assert.NotEqual(sNewDB, elviRen.modGlobal.ServerInfo.DatabaseName)
+        Assert.Equal(sSavedDB, GetSetting(sTitle, "Properties", "DatabaseName", ""))
+    End Sub
+
+    ''' <summary>Issue 18: the server dialog of the connect retry shows the saved server; OK without retyping the password keeps it.</summary>
+    <Fact>
+    Public Sub ServerDialog_OKWithoutRetyping_KeepsThePassword()
+        Dim sCS = NewSystemDatabase("srv")
+        UseDatabase(sCS)
+        Using frm As New elviRen.frmServer
+            WhileShown(frm, Sub() frm.ShowForm(True), Sub() CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty))
+        End Using
+        Assert.Equal("elviRen", elviRen.modGlobal.ServerInfo.Password)
+        Assert.Equal(New SqlConnectionStringBuilder(sCS).InitialCatalog, elviRen.modGlobal.ServerInfo.DatabaseName, ignoreCase:=True)
+    End Sub
+
 End Class

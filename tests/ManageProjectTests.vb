@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports System.Xml.Linq
 Imports elbeZa.BusinessLayer
 Imports elbeZa.DataLayer
 Imports elviRen.modGlobal
@@ -175,10 +176,13 @@ Public Class ManageProjectTests
             Assert.DoesNotContain("0", frm.lvFLD.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
 
             frm.GoEdit()
-            AddField(frm, "NOTE", "Note", "Text")
+            AddField(frm, "NOTE", "Note 5"" & <more>", "Text")
             Assert.True(frm.GoSave())
             Assert.Equal("NOTE", ColumnsOf("Customer")(10))
             Assert.Equal(8, Query("EXEC spGetTblFields @m_tblID = " & lTblID).Rows.Count)
+            ' Issue 17: the fields' XML stays well formed whatever a description holds, which comes back as typed
+            XDocument.Parse(CType(GetPrivate(frm, "objTable"), Table).XMLString)
+            Assert.Equal("Note 5"" & <more>", Query("EXEC spGetTblFields @m_tblID = " & lTblID).Rows(7)("FLD_DESC"))
         End Using
     End Sub
 
@@ -246,12 +250,23 @@ Public Class ManageProjectTests
         ' a failing statement comes back with the server's message, which frmSQL shows
         Dim ex = Assert.Throws(Of SqlException)(Sub() RunAsSqlEditor(REPORT_PROCEDURE))
         Assert.NotEmpty(ex.Message)
+        ' Issue 17: frmSQL's Execute runs a statement once, closing runs nothing again, and a failed one is not OKed
+        Dim bOK As Boolean
+        Assert.Equal({"Command executed sucessfully"}, ExecuteInSqlEditor("CREATE VIEW [dbo].[vwTableNames] AS SELECT tblDesc FROM tblTables", bOK))
+        Assert.True(bOK)
+        Assert.NotEqual("Command executed sucessfully", ExecuteInSqlEditor(REPORT_PROCEDURE, bOK).Single)
+        Assert.False(bOK)
         Using frm = LoadedForm(Of frmCustomRPT)()
             ' Add New offers the user's procedures only, and the first fills the parameter list from sys.parameters
             frm.GoAdd()
             Assert.Equal({"spCustomerReport"}, frm.cmbSPNAME.Items.Cast(Of DataRowView).Select(Function(r) r("SP_NAME").ToString))
             Assert.Equal({"0|@m_ACTIVE|Yes/No|ACTIVE", "0|@m_MIN_QTY|Number|MIN QTY", "0|@m_NAME|Text|NAME", "0|@m_SINCE|Text|SINCE"},
                          frm.lvPRM.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(4).Select(Function(s) s.Text))))
+            ' Issue 17: Delete with no row selected removes nothing; a name typed and OKed is added as a new row
+            CallPrivate(frm, "cmdDelete_Click", frm.cmdDelete, EventArgs.Empty)
+            frm.txtPRMNAME.Text = "@m_EXTRA"
+            CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
+            Assert.Equal({"@m_ACTIVE", "@m_MIN_QTY", "@m_NAME", "@m_SINCE", "@m_EXTRA"}, frm.lvPRM.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         End Using
     End Sub
 
@@ -296,6 +311,49 @@ Public Class ManageProjectTests
         Assert.True(objCommon.CheckDuplicacy(sCS, "tblUsers", "USER_NAME", "Admin"))
         Assert.False(objCommon.CheckDuplicacy(sCS, "tblUsers", "USER_NAME", "Admin2"))
     End Sub
+
+    ''' <summary>
+    ''' Issue 17: frmTable's field buttons and keys with no row selected change nothing, and Cancel in the
+    ''' expression editor (frmTXT, as the Validation button opens it) leaves the field's text as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub TableForm_NoFieldSelected_EditorCancelled_FieldsStay()
+        OpenNewProject("tblsel")
+        Using frm = LoadedForm(Of frmTable)()
+            frm.GoAdd()
+            frm.txtTblDesc.Text = "Customer"
+            AddField(frm, "NAME", "Name", "Text")
+            AddField(frm, "QTY", "Quantity", "Number")
+            For Each sHandler In {"cmdDelete_Click", "cmdUp_Click", "cmdDown_Click"}
+                CallPrivate(frm, sHandler, frm, EventArgs.Empty)
+            Next
+            CallPrivate(frm, "lvFLD_KeyUp", frm.lvFLD, New KeyEventArgs(Keys.Tab))
+            Assert.Equal({"NAME", "QTY"}, frm.lvFLD.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+        End Using
+        Dim sValidation = "0SELECT 1", bOK As Boolean = True
+        Using frmT As New frmTXT
+            WhileShown(frmT, Sub() frmT.ShowForm(sValidation, "Validation", 1, bOK, "NAME,QTY"),
+                       Sub()
+                           frmT.txtTXT.Text = "SELECT 2"
+                           CallPrivate(frmT, "cmdCancel_Click", frmT.cmdCancel, EventArgs.Empty)
+                       End Sub)
+        End Using
+        Assert.False(bOK)
+        Assert.Equal("0SELECT 1", sValidation)
+    End Sub
+
+    ''' <summary>frmSQL shown through its ShowForm, sSQL typed and Execute pressed; returns the messages shown.</summary>
+    Private Function ExecuteInSqlEditor(ByVal sSQL As String, ByRef bOK As Boolean) As List(Of String)
+        Dim bShownOK As Boolean
+        Using frm As New frmSQL
+            ExecuteInSqlEditor = ClosingMessageBoxes(Sub() WhileShown(frm, Sub() frm.ShowForm("", "D", 1, bShownOK, ""),
+                                                                      Sub()
+                                                                          frm.txtTXT.Text = sSQL
+                                                                          CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
+                                                                      End Sub))
+        End Using
+        bOK = bShownOK
+    End Function
 
     ''' <summary>The column names of a user table, in table order.</summary>
     Private Function ColumnsOf(ByVal sTable As String) As String()

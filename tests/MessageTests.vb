@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
@@ -45,6 +46,24 @@ Public Class MessageTests
         Assert.Equal({"Old/ann Full>ben Full"}, Folder(sCS, 2, lBen))
         Assert.Equal({"Old/ann Full>ben Full"}, Folder(sCS, 2, lAnn))
         Assert.Equal({"Reply/ben Full>ann Full"}, Folder(sCS, 0, lAnn))
+    End Sub
+
+    ''' <summary>Issue 17: frmIntMsg lists the Inbox and keeps it when its splitter is moved.</summary>
+    <Fact>
+    Public Sub InboxList_KeptWhenTheSplitterMoves()
+        Dim sCS = NewSystemDatabase("msglist")
+        UseDatabase(sCS)
+        Dim lAnn = AddUser(sCS, "ann", "a", True)
+        Dim lBen = AddUser(sCS, "ben", "b", False)
+        SendMessage(sCS, lAnn, lBen, "Old", Today.AddDays(-2))
+        SendMessage(sCS, lAnn, lBen, "Now", Today)
+        elviRen.modGlobal.CurrentUser = New elviRen.modGlobal.tUser With {.UID = lBen, .UserName = "ben"}
+        Using frm As New elviRen.frmIntMsg
+            CallPrivate(frm, "ResizeCTL")
+            CallPrivate(frm, "LoadData")
+            CallPrivate(frm, "sptMSG_SplitterMoved", frm.sptMSG, New SplitterEventArgs(0, 0, 0, 0))
+            Assert.Equal({"Now", "Old"}, frm.lvMSG.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+        End Using
     End Sub
 
 End Class

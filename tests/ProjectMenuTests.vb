@@ -131,6 +131,7 @@ Public Class ProjectMenuTests
     ''' <summary>
     ''' Issue 10: the Project > Open picker (frmHelp over a hidden numeric prjID, as frmMain calls it) filtered
     ''' as the user types: the filter stays on Project Name, keeps the matching rows, and OK returns the picked row.
+    ''' Issue 17: wildcards and brackets typed match themselves, and OK on a filter that matches nothing picks nothing.
     ''' </summary>
     <Fact>
     Public Sub Picker_TypingFiltersTheVisibleColumn()
@@ -138,6 +139,7 @@ Public Class ProjectMenuTests
         SaveProject(sCS, "Inventory")
         SaveProject(sCS, "Pay Slips")
         Dim lPayroll = SaveProject(sCS, "Payroll")
+        SaveProject(sCS, "Sale 50% [B]")
         Dim parameters() As SqlParameter = {New SqlParameter("@m_SQL", "SELECT prjID,prjDesc AS [Project Name] FROM tblProjects ORDER BY prjDesc")}
         Dim bOK As Boolean = False, sID As String = "", sName As String = ""
         Dim iPay As Integer = -1
@@ -150,6 +152,8 @@ Public Class ProjectMenuTests
                        Next
                        iPay = frm.dgvHelp.RowCount
                        Assert.Equal("Filter by Project Name", frm.lblFilter.Text)
+                       frm.txtFilter.Text = "0% [B"
+                       Assert.Equal("Sale 50% [B]", frm.dgvHelp.Rows(0).Cells(1).Value)
                        frm.txtFilter.Text = "Payr"
                        CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
                    End Sub)
@@ -157,6 +161,14 @@ Public Class ProjectMenuTests
         Assert.Equal(2, iPay)
         Assert.True(bOK)
         Assert.Equal({lPayroll.ToString, "Payroll"}, {sID, sName})
+
+        Dim frmNone As New elviRen.frmHelp
+        WhileShown(frmNone, Sub() frmNone.ShowForm(sCS, "spRunQuery", bOK, sID, 0, parameters, 0),
+                   Sub()
+                       frmNone.txtFilter.Text = "Nothing like it"
+                       CallPrivate(frmNone, "cmdOK_Click", frmNone.cmdOK, EventArgs.Empty)
+                   End Sub)
+        Assert.False(bOK)
     End Sub
 
 End Class

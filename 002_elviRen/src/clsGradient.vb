@@ -31,6 +31,7 @@ Friend Class clsGradient
         ' are mirrored.
         Dim brush As Brush = New Drawing2D.LinearGradientBrush(rect, m_FirstGradColor, m_SecondGradColor, Drawing2D.LinearGradientMode.BackwardDiagonal)
         e.Graphics.FillRectangle(brush, rect)
+        brush.Dispose()
     End Sub
     Public Property FirstColor() As Object
         Get
@@ -77,6 +78,7 @@ Friend Class clsGradient
         Dim b As New System.Drawing.Bitmap(frm.Width, frm.Height)
         Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(b)
         g.FillRectangle(lgb, 0, 0, frm.ClientRectangle.Width, frm.ClientRectangle.Height)
+        g.Dispose()
         frm.BackgroundImage = b
         lgb.Dispose()
     End Sub

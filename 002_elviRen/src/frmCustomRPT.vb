@@ -13,7 +13,7 @@ Public Class frmCustomRPT
     Private objCustomRPT As CustomRPT       'Business Layer CustomRPT object
     Private objCommon As Common             'Business Layer Common object
     ''' <summary>
-    ''' Set only by GoEdit. GoCancel reloads this ID.
+    ''' Set by GoAdd and GoEdit. GoCancel reloads this ID.
     ''' </summary>
     Private prevID As Int64                 'Save prevID for Cancel Purpose
     Private bFldEdit As Boolean             'Check whether Edit in Progress or Add one
@@ -71,8 +71,8 @@ Public Class frmCustomRPT
 
     Private Sub frmCustomRPT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        'Button `Update` and disabled
-        Me.cmdOK.Text = "&Update"
+        'Button `Add Field` and disabled
+        Me.cmdOK.Text = "&Add Field"
         Me.cmdOK.Enabled = False
 
         'Initialize the BL and Enterprise Classes
@@ -160,6 +160,7 @@ Public Class frmCustomRPT
 
         'Set Current Status to Add
         iStatus = 1
+        prevID = Val(txtCRID.Text)
 
         'Call EmptyControls, a general function that resets all the controls to Empty
         EmptyControls(Me)
@@ -169,7 +170,7 @@ Public Class frmCustomRPT
         Me.txtPRMNAME.Enabled = True
         Me.cmbPRMTYPE.Enabled = True
 
-        Me.cmdOK.Text = "&Update"
+        Me.cmdOK.Text = "&Add Field"
         Me.cmdOK.Enabled = False
         Me.cmdRPTExport.Enabled = False
 
@@ -306,9 +307,8 @@ Public Class frmCustomRPT
             0, arrParam, 0, -1, -1, -1, -1, _
             "", -1, "", -1, "", -1, "", -1, "", -1, _
             "", -1, "", -1, "", -1, "", -1, "", -1, "")
-        ' sCondition comes back with the chosen CRID. Val turns an empty or non-numeric result
-        ' into 0.
-        LoadData(, Val(sCondition))
+        ' sCondition comes back with the chosen CRID; if nothing is picked, the report shown stays.
+        If bStatus Then LoadData(, Val(sCondition))
 
     End Sub
 
@@ -520,7 +520,7 @@ Public Class frmCustomRPT
             objListItem.SubItems(4).Text = IIf(chkPickYN.Checked, "Yes", "No").ToString()
             objListItem.SubItems(5).Text = IIf(chkPickYN.Checked, cmbLISTNAME.Text, "").ToString()
 
-            Me.cmdOK.Text = "&Update"
+            Me.cmdOK.Text = "&Add Field"
             Me.cmdOK.Enabled = False
             Me.cmdCancel.Enabled = False
             Me.lvPRM.Enabled = True
@@ -599,8 +599,8 @@ Public Class frmCustomRPT
     ''' </summary>
     Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
 
-        'Perform Action on this Button only if Status is not zero
-        If iStatus = 0 Then Exit Sub
+        'Perform Action on this Button only if Status is not zero and a Row is selected
+        If iStatus = 0 Or Me.lvPRM.SelectedItems.Count = 0 Then Exit Sub
 
         'Removing the Selected Row from the List
         Me.lvPRM.SelectedItems(0).Remove()
@@ -760,8 +760,9 @@ Public Class frmCustomRPT
         bFldEdit = False
         Me.txtPRMNAME.Text = ""
         Me.cmbPRMTYPE.Text = "Text"
-        Me.cmdOK.Text = "&Update"
+        Me.cmdOK.Text = "&Add Field"
         Me.cmdOK.Enabled = False
+        Me.txtPRMNAME.Enabled = True
         Me.txtCRNAME.Focus()
     End Sub
 

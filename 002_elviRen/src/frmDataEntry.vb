@@ -329,7 +329,8 @@ Public Class frmDataEntry
                          "", -1, "", -1, "", -1, "", -1, "", -1, _
                          "")
 
-        LoadData(0, Val(lReturnFld))
+        ' If nothing is picked, the record shown stays.
+        If isCancel Then LoadData(0, Val(lReturnFld))
     End Sub
     Public Sub GoDelete()
         Dim dtW As DataTable = Nothing
@@ -700,10 +701,13 @@ Public Class frmDataEntry
                                     "' AND UPD_FLD='" & obj.TAG & "'"
                 dtIMG = objCommon.GetData(gConnectionString)
 
+                ' The shown picture is released first: it holds its file open.
+                If obj.BackgroundImage IsNot Nothing Then obj.BackgroundImage.Dispose()
                 obj.BackgroundImage = Nothing
                 Me.GetNextControl(obj, True).Tag = ""
                 If dtIMG.Rows.Count > 0 Then
-                    imgName = Environ("TEMP") & "\IMG" & Format(Now, "_ddMMyyyyHHmmss") & ".JPG"
+                    ' One file a picture field, so two fields loaded in the same second do not share it.
+                    imgName = Environ("TEMP") & "\IMG" & Format(Now, "_ddMMyyyyHHmmss") & "_" & obj.TAG & ".JPG"
                     Binary2Data(imgName, dtIMG.Rows(0)("IMG_DATA"))
                     obj.BackgroundImageLayout = ImageLayout.Stretch
                     obj.BackgroundImage = New Bitmap(imgName.Replace("\", IO.Path.DirectorySeparatorChar))   ' Mono's GDI+ takes no "\" path
@@ -881,6 +885,7 @@ Public Class frmDataEntry
             End If
             PBox = GetNextControl(Me.GetNextControl(sender, False), False)
             PBox.BackgroundImageLayout = ImageLayout.Stretch
+            If PBox.BackgroundImage IsNot Nothing Then PBox.BackgroundImage.Dispose()
             PBox.BackgroundImage = pImage
         End With
     End Sub

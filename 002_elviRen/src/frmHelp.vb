@@ -35,6 +35,7 @@ Public Class frmHelp
 
         Dim myPaint As New PaintEventArgs(graphicsObj, Me.ClientRectangle)
         frmHelp_Paint(Me, myPaint)
+        graphicsObj.Dispose()
 
     End Sub
 
@@ -52,6 +53,7 @@ Public Class frmHelp
 
         Dim myPaint As New PaintEventArgs(graphicsObj, Me.ClientRectangle)
         frmHelp_Paint(Me, myPaint)
+        graphicsObj.Dispose()
 
     End Sub
 
@@ -162,7 +164,8 @@ Public Class frmHelp
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        m_OK = True
+        ' A filter that matches no row leaves nothing selected, and that is no choice.
+        m_OK = dgvHelp.SelectedRows.Count > 0
         ' Hiding ends ShowDialog but keeps the grid and its selection for ShowForm to read. m_OK,
         ' not the DialogResult, reports the choice.
         Me.Close()
@@ -183,8 +186,9 @@ Public Class frmHelp
         dgvHelp.DataSource = Nothing
         If txtFilter.Text.Trim <> "" And sColumnHDR.Trim <> "" Then
             ' Quotes are doubled for the filter syntax. For example, column Name and text O'Br
-            ' give [Name] LIKE '%O''Br%', which matches the text anywhere in the value.
-            dtHELP.DefaultView.RowFilter = "[" & sColumnHDR & "]" & " LIKE '%" & txtFilter.Text.Replace("'", "''") & "%'"
+            ' give [Name] LIKE '%O''Br%', which matches the text anywhere in the value. The
+            ' wildcards and brackets typed are bracketed, so they match themselves: 5% gives 5[%].
+            dtHELP.DefaultView.RowFilter = "[" & sColumnHDR & "]" & " LIKE '%" & System.Text.RegularExpressions.Regex.Replace(txtFilter.Text.Replace("'", "''"), "[\[\]*%]", "[$0]") & "%'"
         End If
 
         ' An empty view leaves the grid unbound with no rows and no columns, so the column steps
@@ -273,13 +277,18 @@ Public Class frmHelp
         ElseIf e.KeyCode <> Keys.Down And e.KeyCode <> Keys.Up Then 'ignore the keys down and up
 
             ' Any other key goes to the filter box, after End, so it is added to the end of the
-            ' existing text. Up and Down stay in the grid for moving between rows.
+            ' existing text. Up and Down stay in the grid for moving between rows. The character
+            ' the key types follows in KeyPress: its key code is no character (NumPad5 is 101).
             txtFilter.Focus()
             SendKeys.Send("{END}")
-            SendKeys.Send(Chr(e.KeyValue))
 
         End If
 
+    End Sub
+
+    Private Sub dgvHelp_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvHelp.KeyPress
+        ' + ^ % ~ ( ) { } [ ] are braced, so they are typed instead of read as SendKeys codes.
+        If Not Char.IsControl(e.KeyChar) Then SendKeys.Send(System.Text.RegularExpressions.Regex.Replace(e.KeyChar, "[+^%~(){}\[\]]", "{$0}"))
     End Sub
 
     Private Sub dgvHelp_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvHelp.LostFocus

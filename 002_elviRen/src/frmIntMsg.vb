@@ -24,6 +24,7 @@ Public Class frmIntMsg
     Private Sub frmIntMsg_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         Dim ePaint As New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle)
         frmIntMsg_Paint(Me, ePaint)
+        ePaint.Graphics.Dispose()
     End Sub
 
     Private Sub frmIntMsg_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
@@ -33,6 +34,7 @@ Public Class frmIntMsg
     Private Sub frmIntMsg_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
         Dim ePaint As New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle)
         frmIntMsg_Paint(Me, ePaint)
+        ePaint.Graphics.Dispose()
 
     End Sub
     Public Sub ShowForm(ByVal sConnectionString As String, ByVal sSPName As String,
@@ -144,9 +146,9 @@ Public Class frmIntMsg
                 End If
 
                 lItem.SubItems.Add(objData.Rows(i)("MSG_NOTES").ToString)
-                Dim font As New Font(lItem.Font.FontFamily, lItem.Font.Size, FontStyle.Bold)
                 If objData.Rows(i)("MSG_READ").ToString.ToUpper <> "TRUE" Then
-                    lItem.Font = font
+                    ' The bold font is made only for an unread message, which keeps it.
+                    lItem.Font = New Font(lItem.Font.FontFamily, lItem.Font.Size, FontStyle.Bold)
                 End If
                 ' Sub-item 6 holds "R" or "N", and lvMSG_Click reads it to decide whether to mark
                 ' the message as read. Any MSG_READ value other than "true" (in any case) counts
@@ -203,7 +205,8 @@ Public Class frmIntMsg
     End Sub
 
     Private Sub sptMSG_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles sptMSG.SplitterMoved
-        ListHeaders()
+        ' ListHeaders clears the list, so it runs only while the seven columns are not set yet.
+        If lvMSG.Columns.Count < 7 Then ListHeaders()
         ResizeCTL()
     End Sub
 

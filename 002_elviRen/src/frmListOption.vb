@@ -46,6 +46,7 @@ Public Class frmListOption
         ' directly with a fresh Graphics.
         e1 = New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
         frmListOption_Paint(Me, e1)
+        e1.Graphics.Dispose()
 
     End Sub
 
@@ -60,6 +61,7 @@ Public Class frmListOption
         Dim e1 As PaintEventArgs
         e1 = New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
         frmListOption_Paint(Me, e1)
+        e1.Graphics.Dispose()
 
     End Sub
 

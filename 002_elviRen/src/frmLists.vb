@@ -104,6 +104,8 @@ Public Class frmLists
     Public Sub GoAdd()
         iStatus = 1
         txtLISTNAME.Enabled = True
+        ' Kept so GoCancel can reload the list shown before adding.
+        prevID = Val(txtLISTID.Text)
         EmptyControls(Me)
         cmbLISTFROM.SelectedIndex = 0
         LoadDISFields(0)
@@ -193,7 +195,8 @@ Public Class frmLists
         sSQL = ""
         sParam(0) = New SqlClient.SqlParameter("@m_SQL", "SELECT LISTID,LIST_NAME AS [Lists Name] FROM tblLists ORDER BY LIST_NAME")
         frmHelp.ShowForm(gConnectionString, "spRunQuery", bFind, sSQL, 0, sParam, 0, -1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "")
-        LoadData(, Val(sSQL))
+        ' If nothing is picked, the list shown stays.
+        If bFind Then LoadData(, Val(sSQL))
 
     End Sub
 
@@ -237,6 +240,7 @@ Public Class frmLists
         End If
         If sender.TEXT = "" And iStatus <> 0 = True Then
             MsgBox("Insert Name", MsgBoxStyle.Information)
+            e.Cancel = True
             txtLISTNAME.Focus()
         End If
     End Sub
@@ -364,9 +368,11 @@ Public Class frmLists
 
     Private Sub txtSQL_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtSQL.Validating
 
+        If iStatus = 0 Or bCancel Then Exit Sub
         ' After trimming, the text must start with "SELECT " or "EXEC " in any case.
         If LeftString(txtSQL.Text.Trim, 7).ToUpper = "SELECT " Or LeftString(txtSQL.Text.Trim, 5).ToUpper = "EXEC " Then Exit Sub
         MsgBox("Incorrect Syntax, use SELECT query with TABLE or VIEW / EXEC sql stored procedure", MsgBoxStyle.Information)
+        e.Cancel = True
         txtSQL.Focus()
 
     End Sub

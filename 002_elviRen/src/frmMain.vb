@@ -597,9 +597,9 @@ Public Class frmMain
     Private Sub mnuHowToUse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHowToUse.Click
         Try
             ' Shell throws if hh.exe cannot be started. The Catch then opens the file through its
-            ' file association.
+            ' file association. The path is quoted: a folder name may hold spaces.
             Dim itask As Long
-            itask = Shell("hh.exe " & gAppPath & "\hlpELBEZA.chm", AppWinStyle.MaximizedFocus)
+            itask = Shell("hh.exe """ & gAppPath & "\hlpELBEZA.chm""", AppWinStyle.MaximizedFocus)
         Catch ex As Exception
             Process.Start(gAppPath & "\hlpELBEZA.chm")
         End Try
@@ -610,7 +610,7 @@ Public Class frmMain
             ' This uses the same fallback as the help file: hh.exe first, then the file
             ' association.
             Dim itask As Long
-            itask = Shell("hh.exe " & gAppPath & "\ELBEZADemo.chm", AppWinStyle.MaximizedFocus)
+            itask = Shell("hh.exe """ & gAppPath & "\ELBEZADemo.chm""", AppWinStyle.MaximizedFocus)
         Catch ex As Exception
             Process.Start(gAppPath & "\ELBEZADemo.chm")
         End Try

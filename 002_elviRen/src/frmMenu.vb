@@ -88,6 +88,8 @@ Public Class frmMenu
 
     Public Sub GoAdd()
         iStatus = 1
+        ' Kept so GoCancel can reload the record shown before adding.
+        prevID = Val(txtMnuID.Text)
         EmptyControls(Me)
         txtMnuName.Enabled = True
         cmbRPTDE.SelectedIndex = 0
@@ -149,8 +151,8 @@ Public Class frmMenu
         frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, sValue, 0, _
                          New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@m_SQL", "SELECT mnuID,mnuName AS [Menu Name],mnuDesc AS [Description] FROM tblMenus ORDER BY mnuName")}, _
                          0, -1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "")
-        ' If nothing is picked, sValue stays empty and Val gives 0.
-        LoadData(0, Val(sValue))
+        ' If nothing is picked, the record shown stays.
+        If bCancel Then LoadData(0, Val(sValue))
     End Sub
 
     Public Sub GoDelete()

@@ -14,6 +14,7 @@ Public Partial Class frmMenuRights
     Private Sub frmMenuRights_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         Dim pe As New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
         frmMenuRights_Paint(Me, pe)
+        pe.Graphics.Dispose()
 
     End Sub
 
@@ -24,6 +25,7 @@ Public Partial Class frmMenuRights
     Private Sub frmMenuRights_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
         Dim pe As New System.Windows.Forms.PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
         frmMenuRights_Paint(Me, pe)
+        pe.Graphics.Dispose()
 
     End Sub
 

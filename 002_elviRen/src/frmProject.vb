@@ -93,6 +93,8 @@ Public Class frmProject
 
     Public Sub GoAdd()
         iStatus = 1
+        ' Kept so GoCancel can reload the record shown before adding.
+        prevID = Val(txtPrjID.Text)
 
         EmptyControls(Me)
         txtPrjDesc.Focus()
@@ -141,11 +143,11 @@ Public Class frmProject
         SQLParam(0) = New SqlClient.SqlParameter _
                   ("@m_SQL", "SELECT prjID,prjDesc AS [Project Name] FROM tblProjects ORDER BY prjDesc")
 
-        ' If nothing is picked, sRetFldVal stays empty and Val turns it into ID 0.
+        ' If nothing is picked, the record shown stays.
         frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, _
                   sRetFldVal, 0, SQLParam, 0)
 
-        LoadData(0, Val(sRetFldVal))
+        If bCancel Then LoadData(0, Val(sRetFldVal))
     End Sub
 
     Public Sub GoDelete()

@@ -32,6 +32,7 @@ Public Class frmRD
         ' keeps its background after a wheel scroll.
         Dim e1 As PaintEventArgs = New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle)
         frmRD_Paint(Me, e1)
+        e1.Graphics.Dispose()
     End Sub
 
     Private Sub frmRD_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
@@ -41,6 +42,7 @@ Public Class frmRD
     Private Sub frmRD_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
         Dim e1 As PaintEventArgs = New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle)
         frmRD_Paint(Me, e1)
+        e1.Graphics.Dispose()
     End Sub
 
     Public Sub ShowForm()

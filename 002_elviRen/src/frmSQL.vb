@@ -16,18 +16,7 @@ Public Class frmSQL
         txtTXT.Text = Mid(sSqlTxt, IIf(LeftString(sText, 1) = "D", 1, 2))
         m_OK = False
         Me.ShowDialog()
-        'Execute command so it could be verifyed as Check function
-        If m_OK Then
-            ' Runs the statement again with no Try, so a failure here reaches the caller.
-            Dim dbConn As New SqlConnection
-            Dim cmd As New SqlCommand
-            dbConn.ConnectionString = gConnectionString
-            dbConn.Open()
-            cmd.CommandType = CommandType.Text
-            cmd.CommandText = txtTXT.Text.Trim
-            cmd.Connection = dbConn
-            cmd.ExecuteNonQuery()
-        End If
+        ' Execute has already run the statement: m_OK is True only when it succeeded.
         bOK = m_OK
         Me.Close()
     End Sub
@@ -45,18 +34,18 @@ Public Class frmSQL
            LeftString(txtTXT.Text.Trim, 12).ToUpper = "CREATE VIEW " Or _
            LeftString(txtTXT.Text.Trim, 16).ToUpper = "CREATE FUNCTION " Or _
            LeftString(txtTXT.Text.Trim, 15).ToUpper = "CREATE TRIGGER " Then
-            ' Set before running, so a statement that passed the check but failed still counts as
-            ' OKed and is executed again after the dialog closes.
-            m_OK = True
             Try
-                Dim dbConn As New SqlConnection
-                Dim cmd As New SqlCommand
-                dbConn.ConnectionString = gConnectionString
-                dbConn.Open()
-                cmd.CommandType = CommandType.Text
-                cmd.CommandText = txtTXT.Text.Trim
-                cmd.Connection = dbConn
-                cmd.ExecuteNonQuery()
+                Using dbConn As New SqlConnection
+                    Dim cmd As New SqlCommand
+                    dbConn.ConnectionString = gConnectionString
+                    dbConn.Open()
+                    cmd.CommandType = CommandType.Text
+                    cmd.CommandText = txtTXT.Text.Trim
+                    cmd.Connection = dbConn
+                    cmd.ExecuteNonQuery()
+                End Using
+                ' Set once the statement has run, so a failed one is not OKed.
+                m_OK = True
                 MsgBox("Command executed sucessfully", MsgBoxStyle.Information)
                 txtTXT.Focus()
                 txtTXT.SelectAll()

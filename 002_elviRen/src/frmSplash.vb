@@ -136,6 +136,7 @@ Retry:
         Finally
             SQLDa = Nothing
             SQLCommand = Nothing
+            If SQLConnect IsNot Nothing Then SQLConnect.Close()
             SQLConnect = Nothing
             SaveSetting(My.Application.Info.Title, "Properties", "ServerComputer", ServerInfo.ServerComputer)
             SaveSetting(My.Application.Info.Title, "Properties", "ServerName", ServerInfo.ServerName)

@@ -28,6 +28,7 @@ Public Class frmSysConfig
         ' This redraws the gradient over the whole client area after the view moves.
         Dim painte As New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle)
         Me.frmSysConfig_Paint(Me, painte)
+        painte.Graphics.Dispose()
     End Sub
 
     Private Sub frmSysConfig_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
@@ -37,6 +38,7 @@ Public Class frmSysConfig
     Private Sub frmSysConfig_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
         Dim painte As New PaintEventArgs(Me.CreateGraphics, Me.ClientRectangle)
         Me.frmSysConfig_Paint(Me, painte)
+        painte.Graphics.Dispose()
     End Sub
 
     ''' <summary>

@@ -40,6 +40,12 @@ Public Class frmSystemType
         Me.ShowDialog()
 
         If m_OK Then
+            ' CreateDB reads the server, login and database name from this form's controls, so it
+            ' has to run before Me.Close below. cmdOK only hid the form, so those values are still
+            ' readable. A failed setup is no setup: nothing below is kept for it.
+            m_OK = CreateDB(txtDBName.Text.Trim)
+        End If
+        If m_OK Then
             ' ServerComputer is the text before the first backslash, e.g. "HOST\SQLEXPRESS" gives
             ' "HOST". A name without an instance is kept whole.
             ServerInfo.ServerComputer = cmbServerName.Text.Split(CChar("\"))(0)
@@ -47,10 +53,6 @@ Public Class frmSystemType
             ServerInfo.UserName = txtUserName.Text
             ServerInfo.Password = txtUserPwd.Text
             ServerInfo.DatabaseName = txtDBName.Text
-            ' CreateDB reads the server, login and database name from this form's controls, so it
-            ' has to run before Me.Close below. cmdOK only hid the form, so those values are still
-            ' readable.
-            CreateDB(txtDBName.Text.Trim)
             SaveSetting(My.Application.Info.Title, "Properties", "ServerComputer", ServerInfo.ServerComputer)
             SaveSetting(My.Application.Info.Title, "Properties", "ServerName", ServerInfo.ServerName)
             SaveSetting(My.Application.Info.Title, "Properties", "UserName", ServerInfo.UserName)
@@ -158,12 +160,12 @@ Public Class frmSystemType
 
     ''' <summary>
     ''' Load runs inside ShowDialog, after ShowForm has set the option buttons and disabled OK, so
-    ''' these lines leave OK enabled when the form first appears. The server scan below also runs
-    ''' here, before the form is drawn.
+    ''' these lines leave OK enabled when the form first appears in client mode; in server mode OK
+    ''' waits for Available. The server scan below also runs here, before the form is drawn.
     ''' </summary>
     Private Sub frmSystemType_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         cmdAvailable.Enabled = True
-        cmdOK.Enabled = True
+        cmdOK.Enabled = optClient.Checked
         RefreshSSN()
     End Sub
 
@@ -227,6 +229,7 @@ Public Class frmSystemType
             dtData = Nothing
             cmdSQLCommand = Nothing
 
+            If cnConnection IsNot Nothing Then cnConnection.Close()
             cnConnection = Nothing
         End Try
         ' This runs after Finally whether or not the query succeeded; a matching row also gives
@@ -239,8 +242,8 @@ Public Class frmSystemType
 
     ''' <summary>
     ''' Creates the database on the chosen server, builds its schema from the hidden txtSqlText
-    ''' boxes, then calls CreateProjects. A SqlException at any step is caught here; other exception
-    ''' types reach ShowForm.
+    ''' boxes, then calls CreateProjects. A SqlException at any step is caught here, shown, and the
+    ''' result is False; other exception types reach ShowForm.
     ''' </summary>
     Private Function CreateDB(ByVal sDBName As String) As Boolean
         Dim cnConnection As SqlConnection = Nothing
@@ -276,6 +279,7 @@ Public Class frmSystemType
             cmdSQLCommand.ExecuteNonQuery()
 
             'Renew new connection
+            cnConnection.Close()
             cnConnection = New SqlClient.SqlConnection
             If txtUserName.Text.Trim <> "" Then
                 m_CNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=" & Me.txtDBName.Text.Trim & _
@@ -569,9 +573,11 @@ Public Class frmSystemType
             ' CreateProjects receives the last command object and the still-open connection to the
             ' new database.
             CreateProjects(cmdSQLCommand, cnConnection)
+            CreateDB = True
 
         Catch mySQLException As SqlException
             Cursor.Current = Cursors.Default
+            MsgBox(mySQLException.Message, MsgBoxStyle.Information)
             Me.cmbServerName.Focus()
             CreateDB = False
         Finally
@@ -579,9 +585,9 @@ Public Class frmSystemType
             dtData = Nothing
             cmdSQLCommand = Nothing
 
+            If cnConnection IsNot Nothing Then cnConnection.Close()
             cnConnection = Nothing
         End Try
-        CreateDB = True
         dtTable = Nothing
     End Function
 

@@ -28,8 +28,8 @@ Public Class frmTXT
         m_OK = False
 
         Me.ShowDialog()
-        ' Only a nonzero status writes back. Index 1 with "SELECT a" gives "1SELECT a".
-        If iStatus <> 0 Then
+        ' Only OK with a nonzero status writes back. Index 1 with "SELECT a" gives "1SELECT a".
+        If iStatus <> 0 And m_OK Then
             sSqlTxt = IIf(modGlobal.LeftString(sText, 1) = "D", "", cmbValidation.SelectedIndex) & Me.txtTXT.Text
         End If
         bOK = m_OK

@@ -99,6 +99,8 @@ Public Class frmTable
 
     Public Sub GoAdd()
         iStatus = 1
+        ' Kept so GoCancel can reload the table shown before adding.
+        prevID = Val(txtTblID.Text)
         EmptyControls(Me)
         cmbDataType.Text = "Text"
         txtTblDesc.Enabled = True
@@ -179,7 +181,8 @@ Public Class frmTable
         frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, sIDList, 0, sSQLString, 0, -1, -1, -1, -1, _
                          "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "")
 
-        LoadData(0, Val(sIDList))
+        ' If nothing is picked, the table shown stays.
+        If bCancel Then LoadData(0, Val(sIDList))
     End Sub
 
     Public Sub GoDelete()
@@ -444,7 +447,7 @@ Public Class frmTable
     End Sub
 
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
-        If iStatus = 0 Then Exit Sub
+        If iStatus = 0 Or lvFLD.SelectedItems.Count = 0 Then Exit Sub
         lvFLD.SelectedItems.Item(0).Remove()
         cmdCancel.Enabled = False
         txtFldName.Text = "" : txtFldDesc.Text = "" : cmbDataType.Text = "Text"
@@ -458,6 +461,8 @@ Public Class frmTable
     End Sub
 
     Private Sub ItemClick()
+        ' A key released with no row selected loads nothing.
+        If lvFLD.SelectedItems.Count = 0 Then Exit Sub
         cmdCancel.Enabled = True
         cmdUp.Enabled = True
         cmdDown.Enabled = True
@@ -488,6 +493,7 @@ Public Class frmTable
     End Sub
 
     Private Sub cmdUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUp.Click
+        If lvFLD.SelectedItems.Count = 0 Then Exit Sub
         Dim lvItem As ListViewItem = lvFLD.SelectedItems.Item(0)
         ' The same item object is removed and reinserted, so its ID and sub items move with it. A
         ' row at index 2 goes to 1.
@@ -498,6 +504,7 @@ Public Class frmTable
     End Sub
 
     Private Sub cmdDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDown.Click
+        If lvFLD.SelectedItems.Count = 0 Then Exit Sub
         Dim lvItem As ListViewItem = lvFLD.SelectedItems.Item(0)
         Dim iCurrent As Long = lvItem.Index
         ' The last row cannot move down.
@@ -671,10 +678,11 @@ Public Class frmTable
             Exit Sub
         End If
 
-        ' ID, EDATE and UID are the columns CreateSQL adds itself, so a new table cannot use them
-        ' as field names.
-        If ((sFieldName = "ID") Or (sFieldName = "EDATE") Or (sFieldName = "UID")) And iStatus = 1 Then
+        ' ID, EDATE and UID are the columns CreateSQL adds itself, so no table, new or edited, can
+        ' use them as field names.
+        If (sFieldName = "ID") Or (sFieldName = "EDATE") Or (sFieldName = "UID") Then
             MsgBox("Insert Another Field Name", MsgBoxStyle.Information)
+            e.Cancel = True
             txtFldName.Focus()
             Exit Sub
         End If

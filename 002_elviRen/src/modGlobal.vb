@@ -144,8 +144,8 @@ Friend Module modGlobal
         frm.Left = 0
         frm.Width = MDIForm.Width - 135 + IIf(bAction, 0, 90)
         frm.Height = MDIForm.Height - 110
-        frm.MinimizeBox = bMaximize
-        frm.MaximizeBox = bMinimize
+        frm.MinimizeBox = bMinimize
+        frm.MaximizeBox = bMaximize
         frm.Show()
     End Sub
     Public Function FormLoaded(ByVal frmName As String, ByRef frmCheck As Form) As Boolean
@@ -313,7 +313,8 @@ Friend Module modGlobal
         For i = 0 To sValArray.GetUpperBound(0)
             sXML = sXML & vbCrLf & "<" & sTblName & " "
             For j = 0 To sValArray.GetUpperBound(1)
-                sXML = sXML & sFldArray(j).ToString() & "=" & Chr(34) & sValArray(i, j).ToString() & Chr(34) & " "
+                ' & < and " are written as entities, so a value cannot end its attribute early.
+                sXML = sXML & sFldArray(j).ToString() & "=" & Chr(34) & sValArray(i, j).ToString().Replace("&", "&amp;").Replace(Chr(34), "&quot;").Replace("<", "&lt;") & Chr(34) & " "
             Next
             sXML = sXML & "/>"
         Next

@@ -172,9 +172,9 @@ Friend Module modBusinessLayer
     ''' <summary>
     ''' Reads the rows of an XML string built by modGlobal.PrepareXML:
     ''' "&lt;Root&gt;" then one "&lt;Element A="..." B="..." /&gt;" per row, attributes in the order of
-    ''' sAttributes. PrepareXML does not escape the values, so a value may hold &amp;, &lt;, &gt; or
-    ''' even a double quote. The values are therefore cut out by position, from one known attribute
-    ''' name to the next, rather than by an XML parser, and are returned exactly as typed.
+    ''' sAttributes. PrepareXML writes &amp;, &lt; and the double quote of a value as the entities
+    ''' &amp;amp;, &amp;lt; and &amp;quot;. The values are cut out by position, from one known attribute
+    ''' name to the next, and are returned as typed, those three entities read back.
     ''' An empty or Nothing string gives no rows.
     ''' </summary>
     Friend Function ReadXMLRows(ByVal sXML As String, ByVal sElement As String, ByVal ParamArray sAttributes() As String) As List(Of Dictionary(Of String, String))
@@ -206,7 +206,7 @@ Friend Module modBusinessLayer
                 iEnd = sXML.IndexOf(sEndMark, iStart, StringComparison.Ordinal)
                 If iEnd < 0 Then Exit Do
 
-                dicRow(sAttributes(i)) = sXML.Substring(iStart, iEnd - iStart)
+                dicRow(sAttributes(i)) = sXML.Substring(iStart, iEnd - iStart).Replace("&lt;", "<").Replace("&quot;", """").Replace("&amp;", "&")
                 iPos = iEnd + 1
             Next
             lstRows.Add(dicRow)
