@@ -262,9 +262,10 @@ Public Class ManageProjectTests
             Assert.Equal({"spCustomerReport"}, frm.cmbSPNAME.Items.Cast(Of DataRowView).Select(Function(r) r("SP_NAME").ToString))
             Assert.Equal({"0|@m_ACTIVE|Yes/No|ACTIVE", "0|@m_MIN_QTY|Number|MIN QTY", "0|@m_NAME|Text|NAME", "0|@m_SINCE|Text|SINCE"},
                          frm.lvPRM.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(4).Select(Function(s) s.Text))))
-            ' Issue 17: Delete with no row selected removes nothing; a name typed and OKed is added as a new row
+            ' Issue 17: Delete and Edit with no row selected change nothing; a name typed and OKed is added as a new row
             CallPrivate(frm, "cmdDelete_Click", frm.cmdDelete, EventArgs.Empty)
             frm.txtPRMNAME.Text = "@m_EXTRA"
+            CallPrivate(frm, "cmdEdit_Click", frm.cmdEdit, EventArgs.Empty)
             CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
             Assert.Equal({"@m_ACTIVE", "@m_MIN_QTY", "@m_NAME", "@m_SINCE", "@m_EXTRA"}, frm.lvPRM.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         End Using
@@ -328,7 +329,11 @@ Public Class ManageProjectTests
                 CallPrivate(frm, sHandler, frm, EventArgs.Empty)
             Next
             CallPrivate(frm, "lvFLD_KeyUp", frm.lvFLD, New KeyEventArgs(Keys.Tab))
-            Assert.Equal({"NAME", "QTY"}, frm.lvFLD.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+            ' Edit Field with no row selected leaves Add Field as it was
+            frm.txtFldName.Text = "PRICE"
+            CallPrivate(frm, "cmdEdit_Click", frm.cmdEdit, EventArgs.Empty)
+            CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
+            Assert.Equal({"NAME", "QTY", "PRICE"}, frm.lvFLD.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         End Using
         Dim sValidation = "0SELECT 1", bOK As Boolean = True
         Using frmT As New frmTXT

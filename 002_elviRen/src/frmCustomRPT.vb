@@ -571,8 +571,8 @@ Public Class frmCustomRPT
 
     Private Sub lvPRM_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvPRM.DoubleClick
 
-        'Skipping of Actions if Status is Other than Edit
-        If iStatus = 0 Then Exit Sub
+        'Skipping of Actions if Status is Other than Edit, or if no Row is selected to Update
+        If iStatus = 0 Or Me.lvPRM.SelectedItems.Count = 0 Then Exit Sub
 
         'Set bFldEdit to True when Edit Field is being Performed
         bFldEdit = True

@@ -433,7 +433,8 @@ Public Class frmTable
     End Sub
 
     Private Sub lvFLD_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvFLD.DoubleClick
-        If iStatus = 0 Then Exit Sub
+        ' Update writes back the selected row, so there must be one.
+        If iStatus = 0 Or lvFLD.SelectedItems.Count = 0 Then Exit Sub
 
         bFldEdit = True
         cmdOK.Text = "&Update" : cmdCancel.Text = "&Cancel"
