@@ -29,6 +29,46 @@ Public Class ProjectMenuTests
         Return CLng(objMenu.SaveMenu().Rows(0)("ID"))
     End Function
 
+    Private Declare Function XOpenDisplay Lib "libX11" (ByVal sDisplay As IntPtr) As IntPtr
+    Private Declare Function XDefaultRootWindow Lib "libX11" (ByVal hDisplay As IntPtr) As IntPtr
+    Private Declare Function XInternAtom Lib "libX11" (ByVal hDisplay As IntPtr, ByVal sName As String, ByVal bOnlyIfExists As Boolean) As IntPtr
+    Private Declare Function XChangeProperty Lib "libX11" (ByVal hDisplay As IntPtr, ByVal hWindow As IntPtr, ByVal hProperty As IntPtr, ByVal hType As IntPtr, ByVal iFormat As Integer, ByVal iMode As Integer, ByRef hData As IntPtr, ByVal iCount As Integer) As Integer
+    Private Declare Function XDeleteProperty Lib "libX11" (ByVal hDisplay As IntPtr, ByVal hWindow As IntPtr, ByVal hProperty As IntPtr) As Integer
+    Private Declare Function XSync Lib "libX11" (ByVal hDisplay As IntPtr, ByVal bDiscard As Boolean) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11" (ByVal hDisplay As IntPtr) As Integer
+
+    ''' <summary>
+    ''' Presses sKeys (SendKeys codes) in the picker's grid. SendKeys types into the active window, and Xvfb has no window
+    ''' manager to name it: the picker is named as one names it. Returns how often the grid got a character.
+    ''' </summary>
+    Private Function PressInGrid(ByVal frm As elviRen.frmHelp, ByVal sKeys As String) As Integer
+        Dim iPress As Integer = 0
+        ' A key that keeps coming back to the grid stops when the focus leaves it.
+        Dim hPress As KeyPressEventHandler = Sub(sender, e)
+                                                 iPress += 1
+                                                 If iPress > 10 Then frm.cmdCancel.Focus()
+                                             End Sub
+        Dim hDisplay = XOpenDisplay(IntPtr.Zero)
+        Dim hActive = XInternAtom(hDisplay, "_NET_ACTIVE_WINDOW", False)
+        XChangeProperty(hDisplay, XDefaultRootWindow(hDisplay), hActive, New IntPtr(33), 32, 0, frm.Handle, 1)
+        XSync(hDisplay, False)
+        elviRen.modGlobal.objGrad = New elviRen.clsGradient     ' the picker paints with it, as frmMain leaves it
+        AddHandler frm.dgvHelp.KeyPress, hPress
+        Try
+            frm.dgvHelp.Focus()
+            SendKeys.Send(sKeys)
+            For i = 1 To 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Next
+        Finally
+            RemoveHandler frm.dgvHelp.KeyPress, hPress
+            XDeleteProperty(hDisplay, XDefaultRootWindow(hDisplay), hActive)
+            XCloseDisplay(hDisplay)
+        End Try
+        Return iPress
+    End Function
+
     ''' <summary>The prjDesc frmProject's LoadData shows for a navigation step from the current record.</summary>
     Private Function Navigate(ByVal sCS As String, ByVal iStatus As Integer, Optional ByVal lID As Long = 0, Optional ByVal sDesc As String = "") As String
         Dim objCommon As New Common
@@ -155,6 +195,11 @@ Public Class ProjectMenuTests
                        frm.txtFilter.Text = "0% [B"
                        Assert.Equal("Sale 50% [B]", frm.dgvHelp.Rows(0).Cells(1).Value)
                        frm.txtFilter.Text = "Payr"
+                       ' keys pressed in the grid go to the filter: Backspace takes its last character
+                       PressInGrid(frm, "{BACKSPACE}")
+                       Assert.Equal({"Pay", "2"}, {frm.txtFilter.Text, frm.dgvHelp.RowCount.ToString})
+                       PressInGrid(frm, "r")
+                       Assert.Equal("Payr", frm.txtFilter.Text)
                        CallPrivate(frm, "cmdOK_Click", frm.cmdOK, EventArgs.Empty)
                    End Sub)
 
@@ -166,6 +211,9 @@ Public Class ProjectMenuTests
         WhileShown(frmNone, Sub() frmNone.ShowForm(sCS, "spRunQuery", bOK, sID, 0, parameters, 0),
                    Sub()
                        frmNone.txtFilter.Text = "Nothing like it"
+                       ' with no row left a key pressed in the grid stays there, once
+                       Assert.Equal(1, PressInGrid(frmNone, "x"))
+                       Assert.Equal("Nothing like it", frmNone.txtFilter.Text)
                        CallPrivate(frmNone, "cmdOK_Click", frmNone.cmdOK, EventArgs.Empty)
                    End Sub)
         Assert.False(bOK)

@@ -287,8 +287,16 @@ Public Class frmHelp
     End Sub
 
     Private Sub dgvHelp_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles dgvHelp.KeyPress
+        ' Only a key that KeyDown handed to the filter box is typed there. With no row left the
+        ' grid keeps the focus, and a key sent would come back to it again and again.
+        If Not txtFilter.Focused Then Return
         ' + ^ % ~ ( ) { } [ ] are braced, so they are typed instead of read as SendKeys codes.
-        If Not Char.IsControl(e.KeyChar) Then SendKeys.Send(System.Text.RegularExpressions.Regex.Replace(e.KeyChar, "[+^%~(){}\[\]]", "{$0}"))
+        ' Backspace takes the filter's last character.
+        If e.KeyChar = ControlChars.Back Then
+            SendKeys.Send("{BACKSPACE}")
+        ElseIf Not Char.IsControl(e.KeyChar) Then
+            SendKeys.Send(System.Text.RegularExpressions.Regex.Replace(e.KeyChar, "[+^%~(){}\[\]]", "{$0}"))
+        End If
     End Sub
 
     Private Sub dgvHelp_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgvHelp.LostFocus
