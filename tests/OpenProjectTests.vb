@@ -106,6 +106,12 @@ Public Class OpenProjectTests
             Input(frm, "QTY").Text = "7"
             Assert.True(frm.GoSave())
             Assert.Equal("7", Query("SELECT QTY FROM Customer").Rows.Cast(Of DataRow).Single()(0).ToString)
+
+            ' Add, then Cancel: the record shown before comes back, not the first one
+            AddCustomer("Aaron", 1, False)
+            frm.GoAdd()
+            frm.GoCancel()
+            Assert.Equal({drRow("ID").ToString, "Ann O'Neil"}, {Input(frm, "ID").Text, Input(frm, "NAME").Text})
         End Using
     End Sub
 

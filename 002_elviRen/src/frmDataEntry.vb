@@ -161,6 +161,8 @@ Public Class frmDataEntry
         iStatus = 1
         bCancel = False
         If FirstCTL Is Nothing Then Return
+        ' Kept so GoCancel can reload the record shown before adding.
+        prevID = Val(IdCTL.Text)
         FirstCTL.ENABLED = True
         FirstCTL.Focus()
         bCancel = True      ' Mono validates FirstCTL while it still holds the focus
@@ -172,6 +174,7 @@ Public Class frmDataEntry
 
         For Each objControl In Me.Controls
             If TypeOf objControl Is PictureBox Then
+                If objControl.BackgroundImage IsNot Nothing Then objControl.BackgroundImage.Dispose()
                 objControl.BackgroundImage = Nothing
                 Me.GetNextControl(objControl, True).Tag = ""
             End If
@@ -701,7 +704,7 @@ Public Class frmDataEntry
                                     "' AND UPD_FLD='" & obj.TAG & "'"
                 dtIMG = objCommon.GetData(gConnectionString)
 
-                ' The shown picture is released first: it holds its file open.
+                ' The shown picture is released first.
                 If obj.BackgroundImage IsNot Nothing Then obj.BackgroundImage.Dispose()
                 obj.BackgroundImage = Nothing
                 Me.GetNextControl(obj, True).Tag = ""
@@ -710,7 +713,12 @@ Public Class frmDataEntry
                     imgName = Environ("TEMP") & "\IMG" & Format(Now, "_ddMMyyyyHHmmss") & "_" & obj.TAG & ".JPG"
                     Binary2Data(imgName, dtIMG.Rows(0)("IMG_DATA"))
                     obj.BackgroundImageLayout = ImageLayout.Stretch
-                    obj.BackgroundImage = New Bitmap(imgName.Replace("\", IO.Path.DirectorySeparatorChar))   ' Mono's GDI+ takes no "\" path
+                    imgName = imgName.Replace("\", IO.Path.DirectorySeparatorChar)   ' Mono's GDI+ takes no "\" path
+                    ' A copy is shown, so the temp file is not held open and is deleted at once.
+                    Using bmpFile As New Bitmap(imgName)
+                        obj.BackgroundImage = New Bitmap(bmpFile)
+                    End Using
+                    Kill(imgName)
                 End If
                 Continue For
             End If
@@ -881,7 +889,10 @@ Public Class frmDataEntry
             Me.GetNextControl(sender, False).Tag = ""
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 Me.GetNextControl(sender, False).Tag = .FileName
-                pImage = New Bitmap(.FileName)
+                ' A copy is shown, so the chosen file is not held open.
+                Using bmpFile As New Bitmap(.FileName)
+                    pImage = New Bitmap(bmpFile)
+                End Using
             End If
             PBox = GetNextControl(Me.GetNextControl(sender, False), False)
             PBox.BackgroundImageLayout = ImageLayout.Stretch
