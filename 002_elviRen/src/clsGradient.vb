@@ -79,6 +79,8 @@ Friend Class clsGradient
         Dim g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(b)
         g.FillRectangle(lgb, 0, 0, frm.ClientRectangle.Width, frm.ClientRectangle.Height)
         g.Dispose()
+        ' The background drawn before is released: each call draws a new one.
+        If frm.BackgroundImage IsNot Nothing Then frm.BackgroundImage.Dispose()
         frm.BackgroundImage = b
         lgb.Dispose()
     End Sub

@@ -120,7 +120,14 @@ Public Class frmIntMsg
         objCommon.IDX = iIndex
         objCommon.UID = CurrentUser.UID
         objData = objCommon.GetMsgData(gConnectionString)
+        ' A row's own font (bold while unread) is released once the row is gone: Clear still lays
+        ' out the focused row with it. The other rows use the list's font.
+        Dim lstFonts As New List(Of Font)
+        For Each lItem As ListViewItem In lvMSG.Items
+            If lItem.Font IsNot lvMSG.Font Then lstFonts.Add(lItem.Font)
+        Next
         lvMSG.Items.Clear()
+        lstFonts.ForEach(Sub(fntRow) fntRow.Dispose())
         If objData Is Nothing Then
             Exit Sub
         End If

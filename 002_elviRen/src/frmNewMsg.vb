@@ -19,6 +19,7 @@ Public Class frmNewMsg
     Private Sub frmNewMsg_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
         Dim paintImages As New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
         frmNewMsg_Paint(Me, paintImages)
+        paintImages.Graphics.Dispose()
     End Sub
 
     Private Sub frmNewMsg_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
@@ -29,6 +30,7 @@ Public Class frmNewMsg
     Private Sub frmNewMsg_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
         Dim paintImages As New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
         frmNewMsg_Paint(Me, paintImages)
+        paintImages.Graphics.Dispose()
     End Sub
 
     Public Sub ShowForm(Optional ByVal sMsgReceiver As String = "", Optional ByVal sMsgSubject As String = "", Optional ByVal sMsgNotes As String = "")
