@@ -127,7 +127,9 @@ Public Class frmIntMsg
             If lItem.Font IsNot lvMSG.Font Then lstFonts.Add(lItem.Font)
         Next
         lvMSG.Items.Clear()
-        lstFonts.ForEach(Sub(fntRow) fntRow.Dispose())
+        For Each fntRow As Font In lstFonts
+            fntRow.Dispose()
+        Next
         If objData Is Nothing Then
             Exit Sub
         End If
