@@ -16,12 +16,12 @@ Public Class DAL
         Dim mSqlConnection As SqlConnection = Nothing ' Represents a Microsoft SQL Server database connection
         Dim mSqlCommand As SqlClient.SqlCommand = Nothing ' Represents a database command(Store procedure) that can be performed on a database
         Dim mSqlDataAdapter As SqlDataAdapter = Nothing
-        Dim mSqlParamter As New SqlParameter
+        Dim mSqlParamter As SqlParameter
 
         Try
             ' The table is created before the connection opens, so any failure returns an empty
             ' DataTable rather than Nothing.
-            mdt = (New DataTable)
+            mdt = New DataTable
             mSqlConnection = New SqlConnection
             mSqlCommand = New SqlCommand
 
@@ -216,8 +216,7 @@ Public Class DAL
         Dim mSQLConnection As SqlConnection ' Represents a Microsoft SQL Server database connection
         Dim mSqlCommand As SqlClient.SqlCommand ' Represents a database command(Store procedure) that can be performed on a database
         Dim mSqlParamter As SqlParameter
-        Dim mreturnScalerValue As Int64 = 0
-        Dim mSqlParamLength As Integer
+        Dim mRowsAffected As Int64 = 0
 
 
         Try
@@ -230,21 +229,19 @@ Public Class DAL
             mSqlCommand.CommandText = strSPName
             mSqlCommand.Connection = mSQLConnection
 
-            mSqlParamLength = 0
             If (Not pSQLParameters Is Nothing) = True Then
 
                 For Each mSqlParamter In pSQLParameters
                     mSqlCommand.Parameters.Add(mSqlParamter)
-                    mSqlParamLength = mSqlParamLength + 1
                 Next
             End If
 
             ' This is the affected row count. It is -1 for statements that change no rows or when
             ' the procedure sets NOCOUNT ON.
-            mreturnScalerValue = mSqlCommand.ExecuteNonQuery()
+            mRowsAffected = mSqlCommand.ExecuteNonQuery()
             ' Only a positive count means success. For example, an update touching 3 rows gives
             ' True, while 0 or -1 gives False, as does an error.
-            If mreturnScalerValue > 0 Then
+            If mRowsAffected > 0 Then
                 mReturnVlaue = True
             Else
                 mReturnVlaue = False
