@@ -1,7 +1,7 @@
 Imports elbeZa.DataLayer
 
 ''' <summary>
-''' The first commit's DAL against the SQL Server stand-in: one test a job, then the rules the
+''' The DAL against the SQL Server stand-in: one test a job, then the rules the
 ''' program rests on. DAL shows a message box on any error: failing calls run in ClosingMessageBoxes.
 ''' </summary>
 Public Class DalTests
@@ -45,7 +45,7 @@ Public Class DalTests
     End Sub
 
     ''' <summary>
-    ''' Issue 19: a reader that fails once its connection is open (here on a parameter still held by another command)
+    ''' A reader that fails once its connection is open (here on a parameter still held by another command)
     ''' gives the connection back: the pool holds one connection here, and the next call gets it.
     ''' </summary>
     <Fact>
