@@ -1,5 +1,5 @@
-Imports eBizFrame.DataLayer
-Imports eBizFrame.BusinessLayer
+Imports elbeZa.DataLayer
+Imports elbeZa.BusinessLayer
 Imports System
 Imports System.Data
 Public Partial Class frmMenuRights
