@@ -557,7 +557,7 @@ Public Class frmCustomRPT
 
     End Sub
 
-    Private Sub txtFldName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPRMNAME.KeyPress
+    Private Sub txtPRMNAME_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPRMNAME.KeyPress
 
         e.KeyChar = IIf(CheckNumber(txtPRMNAME, Asc(e.KeyChar), TEXTDATATYPE.TDT_NUMERIC_ALPHA) = False, "", e.KeyChar)
 
@@ -723,13 +723,13 @@ Public Class frmCustomRPT
 
     End Function
 
-    Private Sub txtFldName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPRMNAME.TextChanged
+    Private Sub txtPRMNAME_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPRMNAME.TextChanged
 
         ADDEnable()
 
     End Sub
 
-    Private Sub txtFldName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPRMNAME.Validating
+    Private Sub txtPRMNAME_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPRMNAME.Validating
 
         'Check for Duplicacy and Blank Validation start
 

@@ -70,7 +70,7 @@ Public Class frmNewMsg
         LoadCombo()
     End Sub
 
-    Private Sub cmbSPNAME_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbMSGRECEIVER.SelectedIndexChanged
+    Private Sub cmbMSGRECEIVER_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbMSGRECEIVER.SelectedIndexChanged
     End Sub
     Private Sub LoadCombo()
         objCommon.LoadCombo(gConnectionString, "SELECT UID,FULL_NAME FROM tblUsers WHERE UID<>" & CurrentUser.UID & " ORDER BY FULL_NAME", cmbMSGRECEIVER, "UID", "FULL_NAME")
