@@ -291,8 +291,8 @@ Public Class frmCustomRPT
 
     Public Sub GoFind()
 
-        Dim bStatus As Boolean
-        Dim sCondition As String = ""
+        Dim bRecSelected As Boolean
+        Dim sCRID As String = ""
         Dim arrParam() As SqlClient.SqlParameter
 
         'Get Data Parameters
@@ -302,13 +302,13 @@ Public Class frmCustomRPT
         frmHelp.ShowForm( _
             gConnectionString, _
             "spRunQuery", _
-            bStatus, _
-            sCondition, _
+            bRecSelected, _
+            sCRID, _
             0, arrParam, 0, -1, -1, -1, -1, _
             "", -1, "", -1, "", -1, "", -1, "", -1, _
             "", -1, "", -1, "", -1, "", -1, "", -1, "")
-        ' sCondition comes back with the chosen CRID; if nothing is picked, the report shown stays.
-        If bStatus Then LoadData(, Val(sCondition))
+        ' If nothing is picked, the report shown stays.
+        If bRecSelected Then LoadData(, Val(sCRID))
 
     End Sub
 

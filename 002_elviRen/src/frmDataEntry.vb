@@ -199,7 +199,7 @@ Public Class frmDataEntry
         Dim objC As Object
         Dim dtW As DataTable
         Dim idx As Integer
-        Dim cnt As Integer
+        Dim iOldStatus As Integer
         Dim sFLD As String = ""
         Dim sQry As String = ""
         If iStatus = 1 Then
@@ -305,9 +305,9 @@ Public Class frmDataEntry
             End If
         Next
 
-        cnt = iStatus
+        iOldStatus = iStatus
         iStatus = 0
-        If cnt = 1 Then
+        If iOldStatus = 1 Then
             LoadData(-1)
         Else
             LoadData(0, Val(IdCTL.Text.ToString))
@@ -323,17 +323,17 @@ Public Class frmDataEntry
         LoadData(0, prevID)
     End Sub
     Public Sub GoFind()
-        Dim isCancel As Boolean = False
+        Dim bRecSelected As Boolean = False
         Dim lReturnFld As String = ""
         Dim prmCMD(0) As SqlParameter
         prmCMD(0) = New SqlParameter("@m_SQL", "SELECT " & m_FLDID & "," & m_FLDNAME & " AS [" & FirstLBL.Text & "]," & m_NXTNAME & " AS [" & NextLBL.Text & "] FROM " & m_TBLNAME & " ORDER BY " & m_FLDNAME & "")
-        frmHelp.ShowForm(gConnectionString, "spRunQuery", isCancel, lReturnFld, 0, prmCMD, 0, -1, -1, -1, -1, _
+        frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, lReturnFld, 0, prmCMD, 0, -1, -1, -1, -1, _
                          "", -1, "", -1, "", -1, "", -1, "", -1, _
                          "", -1, "", -1, "", -1, "", -1, "", -1, _
                          "")
 
         ' If nothing is picked, the record shown stays.
-        If isCancel Then LoadData(0, Val(lReturnFld))
+        If bRecSelected Then LoadData(0, Val(lReturnFld))
     End Sub
     Public Sub GoDelete()
         Dim dtW As DataTable = Nothing
@@ -400,7 +400,7 @@ Public Class frmDataEntry
     End Sub
     Public Sub CTLValidating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
         Dim bHelpValue As Boolean = False
-        Dim bHelpCancel As Boolean = False
+        Dim bRecSelected As Boolean = False
         Dim sMSG As String = ""
         Dim dtW As DataTable
         Dim dtF As DataTable
@@ -483,18 +483,18 @@ Public Class frmDataEntry
                                 sSQL = ReplaceFieldValue(sender, dtF, sSQL)
 
                                 prmCMD(0) = New SqlParameter("@m_SQL", sSQL)
-                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bHelpCancel, lReturnFld, 0, prmCMD, -1, -1, -1, -1, -1, _
+                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, lReturnFld, 0, prmCMD, -1, -1, -1, -1, -1, _
                                                  "", -1, "", -1, "", -1, "", -1, "", -1, _
                                                  "", -1, "", -1, "", -1, "", -1, "", -1, _
                                                  sender.text)
                             Else
                                 prmCMD(0) = New SqlParameter("@m_SQL", sSQL)
-                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bHelpCancel, lReturnFld, 0, prmCMD, 0, 1, -1, -1, -1, _
+                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, lReturnFld, 0, prmCMD, 0, 1, -1, -1, -1, _
                                                  "", -1, "", -1, "", -1, "", -1, "", -1, _
                                                  "", -1, "", -1, "", -1, "", -1, "", -1, _
                                                  sender.text)
                             End If
-                            If bHelpCancel Then sender.TEXT = lReturnFld
+                            If bRecSelected Then sender.TEXT = lReturnFld
 
                             If Me.ContainsFocus Then
                                 e.Cancel = True

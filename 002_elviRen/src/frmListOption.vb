@@ -166,10 +166,10 @@ Public Class frmListOption
 
         Dim iCount As Long
 
-        Dim bCancel As Boolean = False
+        Dim bRecSelected As Boolean = False
 
-        Dim dtMnuParam As DataTable
-        Dim dtMnuList As DataTable
+        Dim dtHelpSQL As DataTable
+        Dim dtList As DataTable
         Dim dtValExist As DataTable
 
         Dim objAdd As Object
@@ -204,10 +204,10 @@ Public Class frmListOption
             If LC And Not sender.TEXT.ToString = "" Then
 
                 sListName = dtPRM.Rows(iCount)("LIST_NAME").ToString.ToUpper
-                dtMnuList = GetSqlData("SELECT * FROM tblLISTS WHERE LIST_NAME=@ListName", New SqlParameter("@ListName", sListName))
+                dtList = GetSqlData("SELECT * FROM tblLISTS WHERE LIST_NAME=@ListName", New SqlParameter("@ListName", sListName))
                 ' Only the first letter of LIST_FROM is kept; "S" picks the first frmHelp call
                 ' below, anything else the second.
-                sValue = LeftString(dtMnuList.Rows(0)("LIST_FROM").ToString.ToUpper, 1)
+                sValue = LeftString(dtList.Rows(0)("LIST_FROM").ToString.ToUpper, 1)
 
 
                 dtValExist = GetSqlData("EXEC spGetValueExist @m_LIST_NAME=@ListName,@m_DATA_VALUE=@DataValue,@m_DATA_TYPE=@DataType", _
@@ -220,23 +220,22 @@ Public Class frmListOption
                 If dtValExist.Rows(0)("VAL_EXIST").ToString.ToUpper = "NO" Then
 
 
-                    dtMnuParam = GetSqlData("EXEC spGetHelpSQL @m_LIST_NAME=@ListName", New SqlParameter("@ListName", sListName))
+                    dtHelpSQL = GetSqlData("EXEC spGetHelpSQL @m_LIST_NAME=@ListName", New SqlParameter("@ListName", sListName))
 
-                    If Not dtMnuParam Is Nothing Then
-                        If dtMnuParam.Rows.Count > 0 Then
+                    If Not dtHelpSQL Is Nothing Then
+                        If dtHelpSQL.Rows.Count > 0 Then
 
-                            ParamList(0) = New SqlParameter("@m_SQL", dtMnuParam.Rows(0)("HLP_SQL").ToString.ToUpper)
+                            ParamList(0) = New SqlParameter("@m_SQL", dtHelpSQL.Rows(0)("HLP_SQL").ToString.ToUpper)
 
                             If sValue = "S" Then
-                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, sRetValue, 0, ParamList, -1, -1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, sender.text)
+                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, sRetValue, 0, ParamList, -1, -1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, sender.text)
                             Else
-                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, sRetValue, 0, ParamList, 0, 1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, sender.text)
+                                frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, sRetValue, 0, ParamList, 0, 1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, sender.text)
                             End If
 
-                            ' This bCancel is the local variable, not the field set by
-                            ' CancelStatus; when True, the value returned from help replaces the
+                            ' When a row was picked, the value returned from help replaces the
                             ' entry.
-                            If bCancel = True Then
+                            If bRecSelected = True Then
                                 sender.TEXT = sRetValue
                             End If
 

@@ -189,14 +189,14 @@ Public Class frmLists
     Public Sub GoFind()
 
         Dim bFind As Boolean = False
-        Dim sSQL As String
+        Dim sListID As String
         Dim sParam(0) As SqlClient.SqlParameter
 
-        sSQL = ""
+        sListID = ""
         sParam(0) = New SqlClient.SqlParameter("@m_SQL", "SELECT LISTID,LIST_NAME AS [Lists Name] FROM tblLists ORDER BY LIST_NAME")
-        frmHelp.ShowForm(gConnectionString, "spRunQuery", bFind, sSQL, 0, sParam, 0, -1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "")
+        frmHelp.ShowForm(gConnectionString, "spRunQuery", bFind, sListID, 0, sParam, 0, -1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "")
         ' If nothing is picked, the list shown stays.
-        If bFind Then LoadData(, Val(sSQL))
+        If bFind Then LoadData(, Val(sListID))
 
     End Sub
 

@@ -145,14 +145,14 @@ Public Class frmMenu
     End Sub
 
     Public Sub GoFind()
-        Dim bCancel As Boolean
+        Dim bRecSelected As Boolean
         Dim sValue As String = ""
 
-        frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, sValue, 0, _
+        frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, sValue, 0, _
                          New SqlClient.SqlParameter() {New SqlClient.SqlParameter("@m_SQL", "SELECT mnuID,mnuName AS [Menu Name],mnuDesc AS [Description] FROM tblMenus ORDER BY mnuName")}, _
                          0, -1, -1, -1, -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "")
         ' If nothing is picked, the record shown stays.
-        If bCancel Then LoadData(0, Val(sValue))
+        If bRecSelected Then LoadData(0, Val(sValue))
     End Sub
 
     Public Sub GoDelete()

@@ -17,9 +17,9 @@ Public Class frmNewMsg
     End Sub
 
     Private Sub frmNewMsg_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseWheel
-        Dim paintImages As New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
-        frmNewMsg_Paint(Me, paintImages)
-        paintImages.Graphics.Dispose()
+        Dim ePaint As New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
+        frmNewMsg_Paint(Me, ePaint)
+        ePaint.Graphics.Dispose()
     End Sub
 
     Private Sub frmNewMsg_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
@@ -28,9 +28,9 @@ Public Class frmNewMsg
     End Sub
 
     Private Sub frmNewMsg_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles Me.Scroll
-        Dim paintImages As New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
-        frmNewMsg_Paint(Me, paintImages)
-        paintImages.Graphics.Dispose()
+        Dim ePaint As New PaintEventArgs(Me.CreateGraphics(), Me.ClientRectangle)
+        frmNewMsg_Paint(Me, ePaint)
+        ePaint.Graphics.Dispose()
     End Sub
 
     Public Sub ShowForm(Optional ByVal sMsgReceiver As String = "", Optional ByVal sMsgSubject As String = "", Optional ByVal sMsgNotes As String = "")

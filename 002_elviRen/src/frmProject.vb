@@ -137,17 +137,17 @@ Public Class frmProject
     End Sub
 
     Public Sub GoFind()
-        Dim bCancel As Boolean = False
+        Dim bRecSelected As Boolean = False
         Dim sRetFldVal As String = ""
         Dim SQLParam(0) As SqlClient.SqlParameter
         SQLParam(0) = New SqlClient.SqlParameter _
                   ("@m_SQL", "SELECT prjID,prjDesc AS [Project Name] FROM tblProjects ORDER BY prjDesc")
 
         ' If nothing is picked, the record shown stays.
-        frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, _
+        frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, _
                   sRetFldVal, 0, SQLParam, 0)
 
-        If bCancel Then LoadData(0, Val(sRetFldVal))
+        If bRecSelected Then LoadData(0, Val(sRetFldVal))
     End Sub
 
     Public Sub GoDelete()

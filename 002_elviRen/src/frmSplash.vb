@@ -6,7 +6,7 @@ Public NotInheritable Class frmSplash
     Dim objCommon As New Common
 
     Private Sub frmSplash_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
-        Dim Validate As Boolean = False
+        Dim bOK As Boolean = False
 
         If e.KeyCode = Keys.Escape Then
             frmMain.Show()
@@ -14,9 +14,9 @@ Public NotInheritable Class frmSplash
         End If
 
         If e.KeyCode = Keys.F2 Then
-            ' Nothing further happens unless Validate is True after the call.
-            frmSystemType.ShowForm(True, Validate)
-            If Validate = False Then
+            ' Nothing further happens unless bOK is True after the call.
+            frmSystemType.ShowForm(True, bOK)
+            If bOK = False Then
                 Exit Sub
             End If
 
@@ -76,14 +76,14 @@ Public NotInheritable Class frmSplash
         Dim SQLDa As SqlDataAdapter
         Dim sDatabaseName, sPassword As String
         Dim sDataSource As String = GetSetting(My.Application.Info.Title, "Properties", "ServerComputer", "").Trim
-        Dim sInitialCatalog As String = GetSetting(My.Application.Info.Title, "Properties", "ServerName", "").Trim
-        Dim sSQL As String = GetSetting(My.Application.Info.Title, "Properties", "UserName", "").Trim
+        Dim sServerName As String = GetSetting(My.Application.Info.Title, "Properties", "ServerName", "").Trim
+        Dim sUserName As String = GetSetting(My.Application.Info.Title, "Properties", "UserName", "").Trim
         sPassword = DecryptText(GetSetting(My.Application.Info.Title, "Properties", "UserPwd", "").Trim)
         sDatabaseName = GetSetting(My.Application.Info.Title, "Properties", "DatabaseName", "").Trim
 
         ServerInfo.ServerComputer = sDataSource
-        ServerInfo.ServerName = sInitialCatalog
-        ServerInfo.UserName = sSQL
+        ServerInfo.ServerName = sServerName
+        ServerInfo.UserName = sUserName
         ServerInfo.Password = sPassword
         ServerInfo.DatabaseName = sDatabaseName
 

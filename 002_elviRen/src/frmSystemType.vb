@@ -184,8 +184,8 @@ Public Class frmSystemType
         Dim cnConnection As SqlConnection = Nothing
         Dim dtTable As New DataTable
         Dim cmdSQLCommand As SqlCommand
-        Dim dtData As SqlDataAdapter
-        Dim m_CNString As String
+        Dim daData As SqlDataAdapter
+        Dim sCNString As String
 
         Cursor.Current = Cursors.WaitCursor
         Try
@@ -198,13 +198,13 @@ Public Class frmSystemType
             ' A blank user name selects Windows authentication. Otherwise a SQL Server login is
             ' used with the trimmed user name and password.
             If txtUserName.Text.Trim <> "" Then
-                m_CNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
+                sCNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
                             ";User ID=" & txtUserName.Text.Trim & ";Password=" & txtUserPwd.Text.Trim & ";"
             Else
-                m_CNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
+                sCNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
                             ";Integrated Security=SSPI;"
             End If
-            cnConnection.ConnectionString = m_CNString
+            cnConnection.ConnectionString = sCNString
             cnConnection.Open()
 
             cmdSQLCommand.CommandType = CommandType.Text
@@ -214,8 +214,8 @@ Public Class frmSystemType
             cmdSQLCommand.Connection = cnConnection
 
             'Open 
-            dtData = New SqlDataAdapter(cmdSQLCommand)
-            dtData.Fill(dtTable)
+            daData = New SqlDataAdapter(cmdSQLCommand)
+            daData.Fill(dtTable)
 
         Catch mySQLException As SqlException
             ' Any SqlException, including a failed login or an unreachable server, makes ExistDB
@@ -226,7 +226,7 @@ Public Class frmSystemType
             ExistDB = True
         Finally
             Cursor.Current = Cursors.Default
-            dtData = Nothing
+            daData = Nothing
             cmdSQLCommand = Nothing
 
             If cnConnection IsNot Nothing Then cnConnection.Close()
@@ -250,7 +250,7 @@ Public Class frmSystemType
         Dim dtTable As New DataTable
         Dim cmdSQLCommand As SqlCommand
         Dim dtData As SqlDataAdapter
-        Dim m_CNString As String
+        Dim sCNString As String
 
         Cursor.Current = Cursors.WaitCursor
         Try
@@ -262,13 +262,13 @@ Public Class frmSystemType
             cmdSQLCommand = New SqlClient.SqlCommand
 
             If txtUserName.Text.Trim <> "" Then
-                m_CNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
+                sCNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
                             ";User ID=" & txtUserName.Text.Trim & ";Password=" & txtUserPwd.Text.Trim & ";"
             Else
-                m_CNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
+                sCNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=Master" & _
                             ";Integrated Security=SSPI;"
             End If
-            cnConnection.ConnectionString = m_CNString
+            cnConnection.ConnectionString = sCNString
             cnConnection.Open()
 
             cmdSQLCommand.CommandType = CommandType.Text
@@ -282,13 +282,13 @@ Public Class frmSystemType
             cnConnection.Close()
             cnConnection = New SqlClient.SqlConnection
             If txtUserName.Text.Trim <> "" Then
-                m_CNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=" & Me.txtDBName.Text.Trim & _
+                sCNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=" & Me.txtDBName.Text.Trim & _
                             ";User ID=" & txtUserName.Text.Trim & ";Password=" & txtUserPwd.Text.Trim & ";"
             Else
-                m_CNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=" & Me.txtDBName.Text.Trim & _
+                sCNString = "Data Source=" & cmbServerName.Text & ";Initial Catalog=" & Me.txtDBName.Text.Trim & _
                             ";Integrated Security=SSPI;"
             End If
-            cnConnection.ConnectionString = m_CNString
+            cnConnection.ConnectionString = sCNString
             cnConnection.Open()
 
             cmdSQLCommand = New SqlClient.SqlCommand

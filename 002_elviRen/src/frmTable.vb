@@ -170,19 +170,19 @@ Public Class frmTable
     End Sub
 
     Public Sub GoFind()
-        Dim bCancel As Boolean = False
-        Dim sIDList As String = ""
-        Dim sSQLString() As SqlClient.SqlParameter
+        Dim bRecSelected As Boolean = False
+        Dim sTblID As String = ""
+        Dim sParam() As SqlClient.SqlParameter
 
-        ReDim sSQLString(0)
+        ReDim sParam(0)
         ' The query goes to spRunQuery as the @m_SQL parameter.
-        sSQLString(0) = New SqlClient.SqlParameter("@m_SQL", "SELECT tblID,tblDesc AS [Table Name] FROM tblTables ORDER BY tblDesc")
+        sParam(0) = New SqlClient.SqlParameter("@m_SQL", "SELECT tblID,tblDesc AS [Table Name] FROM tblTables ORDER BY tblDesc")
 
-        frmHelp.ShowForm(gConnectionString, "spRunQuery", bCancel, sIDList, 0, sSQLString, 0, -1, -1, -1, -1, _
+        frmHelp.ShowForm(gConnectionString, "spRunQuery", bRecSelected, sTblID, 0, sParam, 0, -1, -1, -1, -1, _
                          "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "", -1, "")
 
         ' If nothing is picked, the table shown stays.
-        If bCancel Then LoadData(0, Val(sIDList))
+        If bRecSelected Then LoadData(0, Val(sTblID))
     End Sub
 
     Public Sub GoDelete()
@@ -793,9 +793,9 @@ Public Class frmTable
 
     Private Sub cmdDefaultValue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDefaultValue.Click
         Dim i As Integer
-        Dim sExt As String = ""
-        Dim sLogIdentifier As String = ""
-        Dim bCancel As Boolean = False
+        Dim sSqlTxt As String = ""
+        Dim sFieldsList As String = ""
+        Dim bOK As Boolean = False
 
         If txtFldDesc.Text.Trim = "" Then Exit Sub
 
@@ -803,39 +803,39 @@ Public Class frmTable
             ' The names of the other fields are collected for the expression editor; the current
             ' field is left out.
             If lvFLD.Items(i).SubItems(1).Text.Trim <> txtFldName.Text.Trim Then
-                sLogIdentifier = sLogIdentifier & lvFLD.Items(i).SubItems(1).Text.Trim & ","
+                sFieldsList = sFieldsList & lvFLD.Items(i).SubItems(1).Text.Trim & ","
             End If
         Next
 
         ' Drops the trailing comma, e.g. "A,B," becomes "A,B".
-        sLogIdentifier = LeftString(sLogIdentifier, sLogIdentifier.Length - 1)
+        sFieldsList = LeftString(sFieldsList, sFieldsList.Length - 1)
 
-        sExt = txtDefaultValueText.Text.Trim
-        frmTXT.ShowForm(sExt, "DefaultValue", iStatus, bCancel, sLogIdentifier)
-        ' The edited text is kept only when ShowForm returns bCancel as True.
-        If bCancel Then txtDefaultValueText.Text = sExt
+        sSqlTxt = txtDefaultValueText.Text.Trim
+        frmTXT.ShowForm(sSqlTxt, "DefaultValue", iStatus, bOK, sFieldsList)
+        ' The edited text is kept only when ShowForm returns bOK as True.
+        If bOK Then txtDefaultValueText.Text = sSqlTxt
 
     End Sub
 
     Private Sub cmdValidation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdValidation.Click
         Dim i As Integer
-        Dim sExt As String = ""
-        Dim sLogIdentifier As String = ""
-        Dim bCancel As Boolean = False
+        Dim sSqlTxt As String = ""
+        Dim sFieldsList As String = ""
+        Dim bOK As Boolean = False
 
         If txtFldDesc.Text.Trim = "" Then Exit Sub
 
         For i = 0 To lvFLD.Items.Count - 1
             If lvFLD.Items(i).SubItems(1).Text.Trim <> txtFldName.Text.Trim Then
-                sLogIdentifier = sLogIdentifier & lvFLD.Items(i).SubItems(1).Text.Trim & ","
+                sFieldsList = sFieldsList & lvFLD.Items(i).SubItems(1).Text.Trim & ","
             End If
         Next
 
-        sLogIdentifier = LeftString(sLogIdentifier, sLogIdentifier.Length - 1)
+        sFieldsList = LeftString(sFieldsList, sFieldsList.Length - 1)
 
-        sExt = txtValidationText.Text.Trim
-        frmTXT.ShowForm(sExt, "Validation", iStatus, bCancel, sLogIdentifier)
-        If bCancel Then txtValidationText.Text = sExt
+        sSqlTxt = txtValidationText.Text.Trim
+        frmTXT.ShowForm(sSqlTxt, "Validation", iStatus, bOK, sFieldsList)
+        If bOK Then txtValidationText.Text = sSqlTxt
     End Sub
 
 #End Region
