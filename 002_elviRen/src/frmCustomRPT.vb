@@ -859,8 +859,7 @@ Public Class frmCustomRPT
             .InitialDirectory = path
             .FileName = Name
             If .ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
-            Dim sFileName As String = .FileName.ToString()
-            Binary2Data(sFileName, objCRSource)
+            Binary2Data(.FileName, objCRSource)
         End With
 
     End Sub

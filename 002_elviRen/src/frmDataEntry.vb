@@ -287,7 +287,6 @@ Public Class frmDataEntry
         dtW = objDataEntry.SaveDataEntry
 
         Dim sW As String
-        Dim vW As Object
         For Each objC In Me.Controls
             If TypeOf objC Is PictureBox Then
                 sW = Trim(Me.GetNextControl(objC, True).Tag)
@@ -297,8 +296,7 @@ Public Class frmDataEntry
                     objDataEntry.FLDName = FirstCTL.TAG
                     objDataEntry.FLDValue = FirstCTL.TEXT
                     objDataEntry.UpdFld = objC.TAG
-                    vW = IIf(Not sW = "", Data2Binary(sW), "NULL")
-                    objDataEntry.IMGData = vW
+                    objDataEntry.IMGData = IIf(Not sW = "", Data2Binary(sW), "NULL")
 
                     dtW = objDataEntry.SaveImage
                 End If
@@ -461,7 +459,6 @@ Public Class frmDataEntry
         '***** Help Button ****
         '*******************************
         If dtFLD.Rows(idx)("PICK_YN").ToString.ToUpper = "TRUE" Then
-            bHelpValue = True
             bHelpValue = Not (dtFLD.Rows(idx)("NBLANK_YN").ToString.ToUpper = "TRUE")
 
             If Not (bHelpValue And sender.TEXT.ToString = "") Then

@@ -247,14 +247,12 @@ Public Class frmIntMsg
     End Sub
 
     Private Sub lvMSG_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvMSG.Click
-        Dim objData As DataTable = Nothing
         Dim lItem As ListViewItem = lvMSG.SelectedItems(0)
         txtMSG.Text = lItem.SubItems(5).Text.ToString.Trim
         If lItem.SubItems(6).Text.ToString = "N" Then
             objCommon.SQLQuery = "UPDATE TBLMSG SET MSG_READ=1 WHERE ID=" & Val(lItem.Text)
-            objData = objCommon.GetData(gConnectionString)
-            Dim font As New Font(lItem.Font.FontFamily, lItem.Font.Size, FontStyle.Regular)
-            lItem.Font = font
+            objCommon.GetData(gConnectionString)
+            lItem.Font = New Font(lItem.Font.FontFamily, lItem.Font.Size, FontStyle.Regular)
 
         End If
 
@@ -286,7 +284,6 @@ Public Class frmIntMsg
     End Sub
 
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click
-        Dim objData As DataTable = Nothing
         Dim lItem As ListViewItem = lvMSG.SelectedItems(0)
         ' In Trash the row is removed for good. Everywhere else it is only flagged with
         ' MSG_DELETE, which moves it to Trash.

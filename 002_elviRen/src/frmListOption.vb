@@ -172,21 +172,18 @@ Public Class frmListOption
         Dim dtList As DataTable
         Dim dtValExist As DataTable
 
-        Dim objAdd As Object
 
         Dim sValue As String
         Dim sListName As String
 
         Dim ParamList As SqlParameter()
 
-        Dim LC As Boolean
 
 
         Dim sRetValue As String = ""
 
         ReDim ParamList(0)
 
-        objAdd = Me.GetNextControl(sender, True)
 
 
 
@@ -199,9 +196,7 @@ Public Class frmListOption
 
         If dtPRM.Rows(iCount)("PICK_YN").ToString.ToUpper() = "TRUE" Then
 
-            LC = True
-
-            If LC And Not sender.TEXT.ToString = "" Then
+            If Not sender.TEXT.ToString = "" Then
 
                 sListName = dtPRM.Rows(iCount)("LIST_NAME").ToString.ToUpper
                 dtList = GetSqlData("SELECT * FROM tblLISTS WHERE LIST_NAME=@ListName", New SqlParameter("@ListName", sListName))

@@ -251,7 +251,6 @@ Public Class frmLists
     ''' </summary>
     Private Function LoadData(Optional ByVal iStatus As Integer = 0, Optional ByVal iID As Long = 0, Optional ByVal sLISTNAME As String = "") As Boolean
         Dim dData As DataTable = Nothing
-        Dim iCounter As Long = 0
         LoadData = False
         objCommon.Status = iStatus
         objCommon.ID = iID

@@ -133,7 +133,7 @@ Public Class frmMain
         frmSplash.ShowDialog()
 
         Dim bLogin As Boolean
-        Dim objLogin As Object = New frmLogin
+        Dim objLogin As New frmLogin
         objLogin.ShowForm(bLogin)
         ' On a failed login the handler returns early. Both menu strips stay hidden and objCommon
         ' stays Nothing. Every handler that uses objCommon depends on a successful login.
@@ -598,8 +598,7 @@ Public Class frmMain
         Try
             ' Shell throws if hh.exe cannot be started. The Catch then opens the file through its
             ' file association. The path is quoted: a folder name may hold spaces.
-            Dim itask As Long
-            itask = Shell("hh.exe """ & gAppPath & "\hlpELBEZA.chm""", AppWinStyle.MaximizedFocus)
+            Shell("hh.exe """ & gAppPath & "\hlpELBEZA.chm""", AppWinStyle.MaximizedFocus)
         Catch ex As Exception
             Process.Start(gAppPath & "\hlpELBEZA.chm")
         End Try
@@ -609,8 +608,7 @@ Public Class frmMain
         Try
             ' This uses the same fallback as the help file: hh.exe first, then the file
             ' association.
-            Dim itask As Long
-            itask = Shell("hh.exe """ & gAppPath & "\ELBEZADemo.chm""", AppWinStyle.MaximizedFocus)
+            Shell("hh.exe """ & gAppPath & "\ELBEZADemo.chm""", AppWinStyle.MaximizedFocus)
         Catch ex As Exception
             Process.Start(gAppPath & "\ELBEZADemo.chm")
         End Try

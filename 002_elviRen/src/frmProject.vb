@@ -109,8 +109,6 @@ Public Class frmProject
     End Sub
 
     Public Function GoSave() As Boolean
-        Dim Cnt As Boolean = False
-
         Dim dt As DataTable
 
         objProject.prjDesc = StringWithSingleQuote(Trim(txtPrjDesc.Text))
@@ -126,9 +124,8 @@ Public Class frmProject
         ' The saved row is reloaded by the ID that SaveProject returns, so a new record is shown
         ' with its assigned ID.
         LoadData(0, Val(dt.Rows(0).Item("ID").ToString))
-        Cnt = True
 
-        Return Cnt
+        Return True
     End Function
 
     Public Sub GoCancel()

@@ -247,15 +247,12 @@ Public Class frmSystemType
     ''' </summary>
     Private Function CreateDB(ByVal sDBName As String) As Boolean
         Dim cnConnection As SqlConnection = Nothing
-        Dim dtTable As New DataTable
         Dim cmdSQLCommand As SqlCommand
-        Dim dtData As SqlDataAdapter
         Dim sCNString As String
 
         Cursor.Current = Cursors.WaitCursor
         Try
             CreateDB = False
-            dtTable = New DataTable
             cnConnection = New SqlClient.SqlConnection
 
             'Create Database
@@ -582,13 +579,11 @@ Public Class frmSystemType
             CreateDB = False
         Finally
             Cursor.Current = Cursors.Default
-            dtData = Nothing
             cmdSQLCommand = Nothing
 
             If cnConnection IsNot Nothing Then cnConnection.Close()
             cnConnection = Nothing
         End Try
-        dtTable = Nothing
     End Function
 
     ''' <summary>

@@ -259,7 +259,6 @@ Public Class frmTable
     ''' </summary>
     Private Function LoadData(Optional ByVal iStatus As Integer = 0, Optional ByVal iID As Integer = 0, Optional ByVal sTblDesc As String = "") As Boolean
         Dim ds As DataTable = Nothing
-        Dim dsFields As DataTable = Nothing
 
         objCommon.Status = iStatus
         objCommon.ID = iID

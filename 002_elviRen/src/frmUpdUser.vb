@@ -62,7 +62,6 @@ Public Class frmUpdUser
     End Sub
 
     Public Function GoSave() As Boolean
-        Dim dtData As DataTable
 
         GoSave = False
         ' The user name, password and admin flag come from the last committed selection, not from
@@ -73,7 +72,7 @@ Public Class frmUpdUser
         objUser.UserPwd = StringWithSingleQuote(sUserPwd)
         ' The admin flag is sent as 1 or 0.
         objUser.ISAdmin = IIf(bIsAdmin, 1, 0)
-        dtData = objUser.SaveUser
+        objUser.SaveUser()
 
         GoSave = True
     End Function

@@ -54,7 +54,6 @@ Public Class frmUser
 
     Public Function GoSave() As Boolean
 
-        Dim dtblSubBodyEX As DataTable
 
         GoSave = False
 
@@ -70,7 +69,7 @@ Public Class frmUser
         ' A failed SaveValidated returns False before SaveUser is called, so nothing is stored.
         If Not objUser.SaveValidated(txtUserName) Then Exit Function
 
-        dtblSubBodyEX = objUser.SaveUser()
+        objUser.SaveUser()
         GoSave = True
     End Function
 

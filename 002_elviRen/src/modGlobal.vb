@@ -113,7 +113,6 @@ Friend Module modGlobal
         '   [ Last Modified : 2008.10.20 ]
         '====================================================================================================
 
-        Dim objCommon As New elbeZa.DataLayer.DAL
         objSysConfig = New elbeZa.BusinessLayer.SysConfig
 
         gAppPath = My.Application.Info.DirectoryPath
@@ -341,9 +340,7 @@ Friend Module modGlobal
         '   [ Last Modified : 2008.04.23 ]
         '====================================================================================================
 
-        Dim sDsc As String
-        sDsc = Right(sStr, iLength)
-        RightString = sDsc
+        Return Right(sStr, iLength)
     End Function
     Public Function StringWithSingleQuote(ByRef sStr As String) As String
         '====================================================================================================
