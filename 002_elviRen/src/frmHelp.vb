@@ -166,7 +166,7 @@ Public Class frmHelp
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' A filter that matches no row leaves nothing selected, and that is no choice.
         m_OK = dgvHelp.SelectedRows.Count > 0
-        ' Hiding ends ShowDialog but keeps the grid and its selection for ShowForm to read. m_OK,
+        ' Closing ends ShowDialog but keeps the grid and its selection for ShowForm to read. m_OK,
         ' not the DialogResult, reports the choice.
         Me.Close()
     End Sub

@@ -114,8 +114,7 @@ Public Partial Class frmMenuRights
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        ' Hide rather than Close, so ShowDialog returns to ShowForm while the check boxes still
-        ' hold their values; ShowForm closes the form afterwards.
+        ' Closing ends ShowDialog; the check boxes keep their values until ShowForm reads them.
         m_OK = True
         Me.Close()
     End Sub

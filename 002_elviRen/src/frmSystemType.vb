@@ -41,7 +41,7 @@ Public Class frmSystemType
 
         If m_OK Then
             ' CreateDB reads the server, login and database name from this form's controls, so it
-            ' has to run before Me.Close below. cmdOK only hid the form, so those values are still
+            ' has to run before Me.Close below. cmdOK only closed the dialog, so those values are still
             ' readable. A failed setup is no setup: nothing below is kept for it.
             m_OK = CreateDB(txtDBName.Text.Trim)
         End If
@@ -82,7 +82,7 @@ Public Class frmSystemType
     End Sub
 
     ''' <summary>
-    ''' Hiding ends ShowDialog in ShowForm. m_OK is set only in server mode, so in client mode
+    ''' Closing ends ShowDialog in ShowForm. m_OK is set only in server mode, so in client mode
     ''' ShowForm returns bOK False and saves nothing.
     ''' </summary>
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click

@@ -41,8 +41,8 @@ Public Class frmTXT
         ' "SELECT " or "EXEC ", in any case.
         If modGlobal.LeftString(txtTXT.Text.Trim, 7).ToUpper = "SELECT " Or modGlobal.LeftString(txtTXT.Text.Trim, 5).ToUpper = "EXEC " Or txtTXT.Text.Trim = "" Then
             m_OK = True
-            ' The form is hidden, not closed, so ShowForm can still read the controls after
-            ' ShowDialog returns.
+            ' Closing ends ShowDialog; a modal form is not disposed on Close, so ShowForm can still
+            ' read the controls after ShowDialog returns.
             Me.Close()
         Else
             MsgBox("Incorrect Syntax, use SELECT query or EXEC <STORED PROCEDURE>", MsgBoxStyle.Information)
