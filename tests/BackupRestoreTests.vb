@@ -1,7 +1,7 @@
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
-''' Issues 4 and 7: backup through elmeVel's module (the business layer's Backup behind it) and the
+''' Backup through elmeVel's module (the business layer's Backup behind it) and the
 ''' business layer's restore of a given backup file.
 ''' </summary>
 Public Class BackupRestoreTests
@@ -26,7 +26,7 @@ Public Class BackupRestoreTests
     End Sub
 
     ''' <summary>
-    ''' Issue 18: elmeVel's database lists, on the Backup and the Restore tab, are read from the server each time they
+    ''' elmeVel's database lists, on the Backup and the Restore tab, are read from the server each time they
     ''' open, and each read gives its connection back: more openings than a connection pool holds (100) all list.
     ''' </summary>
     <Fact>

@@ -1,7 +1,7 @@
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
-''' Issue 3, the first run on a database built from frmSystemType's scripts: the trial registration,
+''' The first run on a database built from frmSystemType's scripts: the trial registration,
 ''' the first administrator and the login.
 ''' </summary>
 Public Class FirstRunTests
@@ -50,7 +50,7 @@ Public Class FirstRunTests
     End Sub
 
     ''' <summary>
-    ''' Issue 17: Type of System in server mode (as F2 on the splash opens it): OK waits for Available; a setup that
+    ''' Type of System in server mode (as F2 on the splash opens it): OK waits for Available; a setup that
     ''' then fails on the server (the password changed after the check) shows the server's message and is not kept.
     ''' </summary>
     <Fact>
@@ -82,7 +82,7 @@ Public Class FirstRunTests
         Assert.Equal(sSavedDB, GetSetting(sTitle, "Properties", "DatabaseName", ""))
     End Sub
 
-    ''' <summary>Issue 18: the server dialog of the connect retry shows the saved server; OK without retyping the password keeps it.</summary>
+    ''' <summary>The server dialog of the connect retry shows the saved server; OK without retyping the password keeps it.</summary>
     <Fact>
     Public Sub ServerDialog_OKWithoutRetyping_KeepsThePassword()
         Dim sCS = NewSystemDatabase("srv")

@@ -2,7 +2,7 @@ Imports System.Xml.Linq
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
-''' Issue 7, the licence as it stands: product keys (modGlobal's EncryptKey/DecryptKey and the check of
+''' The licence as it stands: product keys (modGlobal's EncryptKey/DecryptKey and the check of
 ''' RegistrationStatus) and the purchase request file frmPurchase writes through the ADODB stand-in.
 ''' </summary>
 Public Class LicenceTests
@@ -45,7 +45,7 @@ Public Class LicenceTests
         Directory.CreateDirectory(sFolder)
         elviRen.modGlobal.gAppPath = sFolder
         elviRen.modGlobal.objGrad = New elviRen.clsGradient
-        ' Issue 13: the machine key comes from GetMachineInfo's WMI query (stubs/WMI): this machine's /etc/machine-id
+        ' The machine key comes from GetMachineInfo's WMI query (stubs/WMI): this machine's /etc/machine-id
         elviRen.modGlobal.MachineInfo = Nothing
         elviRen.modGlobal.GetMachineInfo()
         Dim sUUID = elviRen.modGlobal.MachineInfo.UUID

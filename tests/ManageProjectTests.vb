@@ -151,7 +151,7 @@ Friend Module ProjectSetup
 End Module
 
 ''' <summary>
-''' Issue 5: Project > Manage. Tables, lists, menus, custom reports and the SQL editor through their forms' own
+''' Project > Manage. Tables, lists, menus, custom reports and the SQL editor through their forms' own
 ''' Load, GoAdd and GoSave, which call Table.SaveTable, Lists.SaveLists / DISFieldsData, Menu.SaveMenu /
 ''' LoadMenuFromMenu and CustomRPT.SaveCustomRPT; then the refusals that rest on the business layer.
 ''' </summary>
@@ -180,7 +180,7 @@ Public Class ManageProjectTests
             Assert.True(frm.GoSave())
             Assert.Equal("NOTE", ColumnsOf("Customer")(10))
             Assert.Equal(8, Query("EXEC spGetTblFields @m_tblID = " & lTblID).Rows.Count)
-            ' Issue 17: the fields' XML stays well formed whatever a description holds, which comes back as typed
+            ' The fields' XML stays well formed whatever a description holds, which comes back as typed
             XDocument.Parse(CType(GetPrivate(frm, "objTable"), Table).XMLString)
             Assert.Equal("Note 5"" & <more>", Query("EXEC spGetTblFields @m_tblID = " & lTblID).Rows(7)("FLD_DESC"))
         End Using
@@ -250,7 +250,7 @@ Public Class ManageProjectTests
         ' a failing statement comes back with the server's message, which frmSQL shows
         Dim ex = Assert.Throws(Of SqlException)(Sub() RunAsSqlEditor(REPORT_PROCEDURE))
         Assert.NotEmpty(ex.Message)
-        ' Issue 17: frmSQL's Execute runs a statement once, closing runs nothing again, and a failed one is not OKed
+        ' frmSQL's Execute runs a statement once, closing runs nothing again, and a failed one is not OKed
         Dim bOK As Boolean
         Assert.Equal({"Command executed sucessfully"}, ExecuteInSqlEditor("CREATE VIEW [dbo].[vwTableNames] AS SELECT tblDesc FROM tblTables", bOK))
         Assert.True(bOK)
@@ -262,7 +262,7 @@ Public Class ManageProjectTests
             Assert.Equal({"spCustomerReport"}, frm.cmbSPNAME.Items.Cast(Of DataRowView).Select(Function(r) r("SP_NAME").ToString))
             Assert.Equal({"0|@m_ACTIVE|Yes/No|ACTIVE", "0|@m_MIN_QTY|Number|MIN QTY", "0|@m_NAME|Text|NAME", "0|@m_SINCE|Text|SINCE"},
                          frm.lvPRM.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(4).Select(Function(s) s.Text))))
-            ' Issue 17: Delete and Edit with no row selected change nothing; a name typed and OKed is added as a new row
+            ' Delete and Edit with no row selected change nothing; a name typed and OKed is added as a new row
             CallPrivate(frm, "cmdDelete_Click", frm.cmdDelete, EventArgs.Empty)
             frm.txtPRMNAME.Text = "@m_EXTRA"
             CallPrivate(frm, "cmdEdit_Click", frm.cmdEdit, EventArgs.Empty)
@@ -314,7 +314,7 @@ Public Class ManageProjectTests
     End Sub
 
     ''' <summary>
-    ''' Issue 17: frmTable's field buttons and keys with no row selected change nothing, and Cancel in the
+    ''' frmTable's field buttons and keys with no row selected change nothing, and Cancel in the
     ''' expression editor (frmTXT, as the Validation button opens it) leaves the field's text as it was.
     ''' </summary>
     <Fact>

@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
-''' Issue 7: internal messages, sent with frmNewMsg's INSERT text and deleted with frmIntMsg's
+''' Internal messages, sent with frmNewMsg's INSERT text and deleted with frmIntMsg's
 ''' UPDATE text (both through Common.GetData), listed with GetMsgData as frmIntMsg lists its folders.
 ''' </summary>
 Public Class MessageTests
@@ -48,7 +48,7 @@ Public Class MessageTests
         Assert.Equal({"Reply/ben Full>ann Full"}, Folder(sCS, 0, lAnn))
     End Sub
 
-    ''' <summary>Issue 17: frmIntMsg lists the Inbox and keeps it when its splitter is moved.</summary>
+    ''' <summary>frmIntMsg lists the Inbox and keeps it when its splitter is moved.</summary>
     <Fact>
     Public Sub InboxList_KeptWhenTheSplitterMoves()
         Dim sCS = NewSystemDatabase("msglist")

@@ -5,7 +5,7 @@ Imports elbeZa.DataLayer
 Imports elviRen.modGlobal
 
 ''' <summary>
-''' Issue 6: Project > Open on a project defined through the manage forms (see ProjectSetup): table Customer with a
+''' Project > Open on a project defined through the manage forms (see ProjectSetup): table Customer with a
 ''' field of each type (NAME not blank, COLOUR picking from list Colours), data entry menu Customers, report
 ''' Customer List on spCustomerReport and its reporting menu Customer Report under Reports. A database a test.
 ''' </summary>
@@ -130,7 +130,7 @@ Public Class OpenProjectTests
             Assert.Equal(File.ReadAllBytes(sImage), Query("SELECT IMG_DATA FROM TBLIMAGES WHERE FLD_NAME = 'NAME' AND FLD_VALUE = 'Ann' AND UPD_FLD = 'PHOTO'").Rows(0)(0))
             Assert.NotNull(CType(Input(frm, "PHOTO"), PictureBox).BackgroundImage)
 
-            ' Issue 11: another row loaded (Last), edited and saved without a picture gets none; one chosen while editing is its own
+            ' Another row loaded (Last), edited and saved without a picture gets none; one chosen while editing is its own
             AddCustomer("Bob", 1, False)
             frm.GoLast()
             SetPrivate(frm, "iStatus", 2)

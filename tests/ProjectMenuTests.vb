@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
-''' Issue 3: projects saved, navigated and deleted as frmProject does it (Project, Common.GetData),
+''' Projects saved, navigated and deleted as frmProject does it (Project, Common.GetData),
 ''' and the project menu that frmMain builds with Common.LoadMenu.
 ''' </summary>
 Public Class ProjectMenuTests
@@ -169,9 +169,9 @@ Public Class ProjectMenuTests
     End Sub
 
     ''' <summary>
-    ''' Issue 10: the Project > Open picker (frmHelp over a hidden numeric prjID, as frmMain calls it) filtered
+    ''' The Project > Open picker (frmHelp over a hidden numeric prjID, as frmMain calls it) filtered
     ''' as the user types: the filter stays on Project Name, keeps the matching rows, and OK returns the picked row.
-    ''' Issue 17: wildcards and brackets typed match themselves, and OK on a filter that matches nothing picks nothing.
+    ''' Wildcards and brackets typed match themselves, and OK on a filter that matches nothing picks nothing.
     ''' </summary>
     <Fact>
     Public Sub Picker_TypingFiltersTheVisibleColumn()

@@ -1,7 +1,7 @@
 Imports elbeZa.BusinessLayer
 
 ''' <summary>
-''' Issues 3 and 7: users (add with the duplicate check, change password, update) and the system
+''' Users (add with the duplicate check, change password, update) and the system
 ''' configuration, through the forms' public members and the business layer.
 ''' </summary>
 Public Class UserConfigTests
