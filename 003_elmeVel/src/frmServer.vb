@@ -62,13 +62,10 @@ Public Class frmServer
     ''' Returns False through the default value when the server or database is blank.
     ''' </summary>
     Public Function OKEnable() As Boolean
-        Dim bStatus As Boolean = False
-
         If (cmbServerName.Text.ToString.Trim = "") Then Exit Function
         If cmbDBName.Text.ToString.Trim = "" Then Exit Function
 
-        bStatus = True
-        Return bStatus
+        Return True
     End Function
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
@@ -93,9 +90,9 @@ Public Class frmServer
         Dim dc1 As DataColumn
         Dim dc2 As DataColumn
         Dim dc3 As DataColumn
-        Dim dcHuman As String
-        Dim dcInstance As String
-        Dim dcName As String
+        Dim strFinalName As String
+        Dim strInstanceName As String
+        Dim strServerName As String
 
         'Initializing New Datatable
 
@@ -118,18 +115,18 @@ Public Class frmServer
         For Each drSerInst In dtServer.Rows
             drNewRow = dtSerInstFormated.Rows.Add
 
-            dcName = drSerInst("ServerName")
+            strServerName = drSerInst("ServerName")
             ' A default instance has a null name; ToString gives "" for it.
-            dcInstance = drSerInst("InstanceName").ToString
-            dcHuman = dcName
+            strInstanceName = drSerInst("InstanceName").ToString
+            strFinalName = strServerName
 
             ' A default instance shows as the bare server name, a named one as "server\instance";
             ' this display text is what gets saved.
-            If dcInstance.Trim <> "" Then dcHuman = dcHuman & "\" & dcInstance
+            If strInstanceName.Trim <> "" Then strFinalName = strFinalName & "\" & strInstanceName
 
-            drNewRow("SERVER_NAME") = dcName
-            drNewRow("INSTANCE_NAME") = dcInstance
-            drNewRow("SVRINST_NAME") = dcHuman
+            drNewRow("SERVER_NAME") = strServerName
+            drNewRow("INSTANCE_NAME") = strInstanceName
+            drNewRow("SVRINST_NAME") = strFinalName
 
         Next
 

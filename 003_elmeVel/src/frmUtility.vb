@@ -47,10 +47,6 @@ Public Class frmUtility
     ''' Returns True only when both the server and database boxes hold non-blank text.
     ''' </summary>
     Public Function OKEnableBackup() As Boolean
-        Dim bFlag As Boolean
-
-        bFlag = False
-
         ' Only the server and database are required; blank credentials are valid because they mean
         ' Windows authentication.
         If cmbServerNameBackup.Text.ToString.Trim = "" Then
@@ -61,9 +57,7 @@ Public Class frmUtility
             Exit Function
         End If
 
-        bFlag = True
-
-        Return bFlag
+        Return True
     End Function
 
     Private Sub RefreshSSNBackup()
@@ -78,13 +72,13 @@ Public Class frmUtility
         Catch ex As NotImplementedException
         End Try
         Dim dtFinal As New System.Data.DataTable
-        Dim dcInstanceName As New System.Data.DataColumn("SERVER_NAME", System.Type.GetType("System.String"))
-        Dim dcServerName As New System.Data.DataColumn("INSTANCE_NAME", System.Type.GetType("System.String"))
+        Dim dcServerName As New System.Data.DataColumn("SERVER_NAME", System.Type.GetType("System.String"))
+        Dim dcInstanceName As New System.Data.DataColumn("INSTANCE_NAME", System.Type.GetType("System.String"))
         Dim dcFinalName As New System.Data.DataColumn("SVRINST_NAME", System.Type.GetType("System.String"))
         Dim dr As DataRow
         Dim drF As DataRow
-        dtFinal.Columns.Add(dcInstanceName)
         dtFinal.Columns.Add(dcServerName)
+        dtFinal.Columns.Add(dcInstanceName)
         dtFinal.Columns.Add(dcFinalName)
 
         For Each dr In table.Rows
@@ -113,7 +107,7 @@ Public Class frmUtility
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub frmServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUtility_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     End Sub
 
@@ -256,10 +250,6 @@ Public Class frmUtility
     End Sub
 
     Public Function OKEnableRestore() As Boolean
-        Dim bFlag As Boolean
-
-        bFlag = False
-
         If cmbServerNameRestore.Text.ToString.Trim = "" Then
             Exit Function
         End If
@@ -268,9 +258,7 @@ Public Class frmUtility
             Exit Function
         End If
 
-        bFlag = True
-
-        Return bFlag
+        Return True
     End Function
 
     Private Sub RefreshSSNRestore()
@@ -284,13 +272,13 @@ Public Class frmUtility
         Catch ex As NotImplementedException
         End Try
         Dim dtFinal As New System.Data.DataTable
-        Dim dcInstanceName As New System.Data.DataColumn("SERVER_NAME", System.Type.GetType("System.String"))
-        Dim dcServerName As New System.Data.DataColumn("INSTANCE_NAME", System.Type.GetType("System.String"))
+        Dim dcServerName As New System.Data.DataColumn("SERVER_NAME", System.Type.GetType("System.String"))
+        Dim dcInstanceName As New System.Data.DataColumn("INSTANCE_NAME", System.Type.GetType("System.String"))
         Dim dcFinalName As New System.Data.DataColumn("SVRINST_NAME", System.Type.GetType("System.String"))
         Dim dr As DataRow
         Dim drF As DataRow
-        dtFinal.Columns.Add(dcInstanceName)
         dtFinal.Columns.Add(dcServerName)
+        dtFinal.Columns.Add(dcInstanceName)
         dtFinal.Columns.Add(dcFinalName)
 
         For Each dr In table.Rows
@@ -323,7 +311,7 @@ Public Class frmUtility
     End Sub
 
     ''' <summary>
-    ''' Same as RefreshDBRestore's Backup counterpart, but reads the Restore tab's fields.
+    ''' Same as RefreshDBBackup, but reads the Restore tab's fields.
     ''' </summary>
     Private Sub RefreshDBRestore()
         Dim dt As DataTable = Nothing
