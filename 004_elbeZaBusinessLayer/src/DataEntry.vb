@@ -142,7 +142,7 @@ Public Class DataEntry
 
     ''' <summary>
     ''' The project for CheckTransaction. frmDataEntry.GoDelete then reuses it for the key of the
-    ''' record to delete (frmDataEntry.vb:357), which is what DeleteDataEntry reads.
+    ''' record to delete, which is what DeleteDataEntry reads.
     ''' </summary>
     Public Property prjID() As Long
         Get
